@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports Excel
+Imports Microsoft.Office.Interop.Excel
 Imports System.Data.OleDb
 Partial Public Class Cl1
 

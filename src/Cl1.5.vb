@@ -389,7 +389,7 @@ L0:
         ' boundary check.
         NENN = Year(Today) - 1988
         GATU = Month(Today)
-        HI = Day(Today)
+        HI = DateAndTime.Day(Today)
 
         dateW = "平成" & NENN & "年" & GATU & "月" & HI & "日"
         Return dateW
@@ -656,7 +656,7 @@ L0:
         End If
         Return Scale
     End Function
-    Public Sub SaveExcel(ByVal Title As String, ByVal xlBook As Excel.Workbook, ByVal xlApp As Excel.Application)
+    Public Function SaveExcel(ByVal Title As String, ByVal xlBook As Excel.Workbook, ByVal xlApp As Excel.Application) As Boolean
         Dim ii As Integer
         Dim ss As Date
         Dim CurrentDIr As String
@@ -669,7 +669,7 @@ L0:
 
         ' 7 is the No button, and choosing it keeps Excel open without saving.
         If ii = 7 Then
-            Exit Sub
+            Exit Function
         End If
 
         ' The timestamp down to the second keeps repeated saves from overwriting each other.
@@ -685,6 +685,27 @@ L0:
         MsgBoxStyle.OkOnly + MsgBoxStyle.Information + MsgBoxStyle.MsgBoxSetForeground, _
         "Excelファイル作成情報")
 
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Shows the wait cursor while an export builds its workbook. ENDExcel puts it back.
+    ''' </summary>
+    Public Sub ShowStartExcel()
+        Cursor.Current = Cursors.WaitCursor
+    End Sub
+
+    ''' <summary>
+    ''' Saved is what SaveExcel returned. A saved workbook's Excel has been quit, so what is left of it
+    ''' is let go; an unsaved one stays open for the user.
+    ''' </summary>
+    Public Sub DeleteExcel(ByVal Saved As Boolean)
+        If Saved Then GC.Collect()
+    End Sub
+
+    Public Sub ENDExcel()
+        GC.WaitForPendingFinalizers()
+        Cursor.Current = Cursors.Default
     End Sub
     ''' <summary>
     ''' Each TYhenkan entry is kihon with the remaining characters split differently between its

@@ -35,6 +35,7 @@ Partial Public Class Form1
 	
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'ロードイベント
+        objMultex = New System.Threading.Mutex()
         With New Cl1
             .Init()
             .Main()
@@ -79,6 +80,8 @@ Partial Public Class Form1
         RadioButton2.Visible = False
         ProgressBar1.Visible = False
         Panel1.Height = 936
+        Panel1Hi = Panel1.Height
+        B6Left = Button6.Left
 
         ' Nodes(0) to Nodes(3) refer to the root nodes by the order they are added, so adding or
         ' moving a root changes which index each later block must use.
