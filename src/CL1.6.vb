@@ -299,12 +299,139 @@ Partial Public Class Cl1
         Dim xlWBook1 As Excel.Workbook
         Dim xlWSheet1 As Excel.Worksheet
 
+        Dim xlWSheet2 As Excel.Worksheet
+        Dim xlWSheet3 As Excel.Worksheet
+        Dim xlER As Excel.Range
+        Dim Kyori As Integer
+        Dim Gyo As Integer
+        Dim Wk As String
+
+        Dim strName As String
+        Dim strName2 As String
+
         appEXL = New Excel.ApplicationClass
+        Gyo = 4
+
+        strName = "ﾛｸﾞ,ｺﾝﾄﾛｰﾙ･ﾌｧｲﾙ"
+        strName2 = "コントロール・ファイル"
+        On Error Resume Next
         appEXL.Visible = True
 
         '## Workbookの追加
         xlWBook1 = appEXL.Workbooks.Add
         xlWSheet1 = xlWBook1.Sheets(1)
+        xlWSheet2 = xlWBook1.Sheets(2)
+        xlWSheet3 = xlWBook1.Sheets(3)
+        xlWSheet3.Delete()
+
+        xlWSheet1.Name = strName
+        xlWSheet2.Name = strName2
+
+        ' 1枚目: REDOLOGファイル (PrintA0〜PrintA6)
+        With xlWSheet1
+            .Range("B2").Font.Name = "ＭＳ 明朝"
+            .Range("B2").Font.Size = 13
+            .Range("B2").Font.Bold = True
+            .Range("B2").Font.Underline = True
+            .Range("F2").Font.Size = 9
+
+            .Range("B1").ColumnWidth = 8
+            .Range("C1").ColumnWidth = 10
+            .Range("D1").ColumnWidth = 20
+            .Range("E1").ColumnWidth = 40
+            .Range("F1").ColumnWidth = 10
+            .Range("G1").ColumnWidth = 8
+            .Range("H1").ColumnWidth = 12
+
+            .Cells(2, 2) = PrintTitle
+            .Cells(2, 6) = PrintTime
+        End With
+
+        With xlWSheet1
+            For Kyori = 0 To PrintLineCount - 1
+                Gyo = Gyo + 1
+                .Cells(Gyo, 2) = PrintA0(Kyori)
+                .Cells(Gyo, 3) = " " & PrintA1(Kyori)
+                .Cells(Gyo, 4) = PrintA2(Kyori)
+                .Cells(Gyo, 5) = PrintA3(Kyori)
+                .Cells(Gyo, 6) = PrintA4(Kyori)
+                .Cells(Gyo, 7) = PrintA5(Kyori)
+                .Cells(Gyo, 8) = PrintA6(Kyori)
+            Next
+        End With
+
+        Wk = Gyo.ToString
+
+        xlER = xlWSheet1.Range("B4:H" & Wk)
+        With xlER
+            .Interior.ColorIndex = 19
+            .Borders(Excel.XlBordersIndex.xlInsideHorizontal).Weight = 2
+            .Borders(Excel.XlBordersIndex.xlInsideVertical).Weight = 2
+
+            .BorderAround(6, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic)
+        End With
+
+        With xlWSheet1
+            For Kyori = 1 To 7
+                .Cells(4, Kyori + 1) = PrintHeader(Kyori - 1)
+                .Cells(4, Kyori + 1).Interior.ColorIndex = 20
+            Next
+        End With
+
+        Wk = "このﾃﾞｰﾀは,OraDotNet.exeのDocument Excel転送ﾄﾞﾗｲﾊﾞｰで自動作成したものです。"
+        xlWSheet1.Range("B" & (Gyo + 2).ToString).Font.Size = 9
+        xlWSheet1.Cells(Gyo + 2, 2) = Wk
+
+        ' 2枚目: コントロール・ファイル情報 (PrintB0〜PrintB3)
+        Gyo = 4
+
+        With xlWSheet2
+            .Range("B2").Font.Name = "ＭＳ 明朝"
+            .Range("B2").Font.Size = 13
+            .Range("B2").Font.Bold = True
+            .Range("B2").Font.Underline = True
+
+            .Range("B1").ColumnWidth = 6
+            .Range("C1").ColumnWidth = 20
+            .Range("D1").ColumnWidth = 40
+            .Range("E1").ColumnWidth = 12
+
+            .Cells(2, 2) = PrintTitle2
+        End With
+
+        With xlWSheet2
+            For Kyori = 0 To PrintLineCount2 - 1
+                Gyo = Gyo + 1
+                .Cells(Gyo, 2) = PrintB0(Kyori)
+                .Cells(Gyo, 3) = PrintB1(Kyori)
+                .Cells(Gyo, 4) = PrintB2(Kyori)
+                .Cells(Gyo, 5) = PrintB3(Kyori)
+            Next
+        End With
+
+        Wk = Gyo.ToString
+
+        xlER = xlWSheet2.Range("B4:E" & Wk)
+        With xlER
+            .Interior.ColorIndex = 19
+            .Borders(Excel.XlBordersIndex.xlInsideHorizontal).Weight = 2
+            .Borders(Excel.XlBordersIndex.xlInsideVertical).Weight = 2
+
+            .BorderAround(6, Excel.XlBorderWeight.xlMedium, Excel.XlColorIndex.xlColorIndexAutomatic)
+        End With
+
+        With xlWSheet2
+            For Kyori = 1 To 4
+                .Cells(4, Kyori + 1) = PrintHeader2(Kyori - 1)
+                .Cells(4, Kyori + 1).Interior.ColorIndex = 20
+            Next
+        End With
+
+        Wk = "このﾃﾞｰﾀは,OraDotNet.exeのDocument Excel転送ﾄﾞﾗｲﾊﾞｰで自動作成したものです。"
+        xlWSheet2.Range("B" & (Gyo + 2).ToString).Font.Size = 9
+        xlWSheet2.Cells(Gyo + 2, 2) = Wk
+
+        SaveExcel(strName, xlWBook1, appEXL)
 
     End Sub
     '##############################################################################

@@ -206,13 +206,16 @@ Partial Class Form1
         Me.Timer1.Interval = 3000
         Me.Timer2.Interval = 3000
         '
+        'PrintDocument2: the A4 landscape (横) reports
+        '
+        Me.PrintDocument2.DefaultPageSettings.Landscape = True
+        '
         'PrintPreviewDialog1
         '
         Me.PrintPreviewDialog1.Document = Me.PrintDocument1
         '
         'Form1
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(1272, 992)
         Me.Controls.Add(Me.TreeView1)
