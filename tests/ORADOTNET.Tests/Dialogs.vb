@@ -3,7 +3,8 @@ Imports System.Reflection
 ''' <summary>
 ''' Answers the modal boxes a step raises (MsgBox, InputBox and other dialogs) from a timer on the UI
 ''' thread, and keeps what each box said. Each answer is used once, in order: a MsgBoxResult for a
-''' message box, a String for an InputBox (Nothing cancels it); with no answer left, a box is closed.
+''' message box or another dialog, a String for an InputBox; with no answer left, a message box gets
+''' OK and any other dialog is cancelled.
 ''' </summary>
 Public Class Dialogs
     Implements IDisposable
@@ -40,6 +41,8 @@ Public Class Dialogs
                 If box IsNot Nothing AndAlso TypeOf answer Is String AndAlso f.AcceptButton IsNot Nothing Then
                     box.Text = CStr(answer)
                     f.AcceptButton.PerformClick()
+                ElseIf TypeOf answer Is MsgBoxResult Then
+                    f.DialogResult = CType(CInt(answer), DialogResult)
                 Else
                     f.DialogResult = DialogResult.Cancel
                 End If

@@ -1,0 +1,70 @@
+Imports System.Drawing.Printing
+Imports System.IO
+
+Public Class PrintTests
+
+    ''' <summary>Draws a document's pages through its PrintPage handler into images.</summary>
+    Private Shared Function Pages(doc As PrintDocument) As Bitmap()
+        Dim preview As New PreviewPrintController()
+        doc.PrintController = preview
+        doc.Print()
+        Return preview.GetPreviewPageInfo().Select(Function(p) CType(p.Image, Bitmap)).ToArray()
+    End Function
+
+    Private Shared Function Same(a As Bitmap, b As Bitmap) As Boolean
+        For y = 0 To a.Height - 1 Step 2
+            For x = 0 To a.Width - 1 Step 2
+                If a.GetPixel(x, y) <> b.GetPixel(x, y) Then Return False
+            Next
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The page is drawn from the view's title: blanking PrintTitle changes the page, and the
+    ''' same data draws the same page again (the page counters start over for the next job).
+    ''' </summary>
+    <Theory>
+    <InlineData("全体情報\Oracle基本情報", 1)>
+    <InlineData("オンラインモニター\ｾｯｼｮﾝﾕｰｻﾞ･ﾓﾆﾀｰ", 2)>
+    Public Sub APageIsDrawnWithTheViewsTitle(entry As String, document As Integer)
+        Using app As New App()
+            app.Open(entry)
+            Dim doc = If(document = 1, app.Main.PrintDocument1, app.Main.PrintDocument2)
+            Dim first = Pages(doc)
+            Assert.Single(first)
+            Assert.True(Same(first(0), Pages(doc)(0)), "a second job draws the same page")
+            Dim title = PrintTitle
+            PrintTitle = ""
+            Try
+                Assert.False(Same(first(0), Pages(doc)(0)), "the title is on the page")
+            Finally
+                PrintTitle = title
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PrintOutWritesAPdfAndCancelPrintsNothing()
+        Dim folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PDF")
+        Directory.CreateDirectory(folder)
+        Using app As New App()
+            app.Open("全体情報\Oracle基本情報")
+            Dim before = Directory.GetFiles(folder).Length
+            Using boxes As New Dialogs(MsgBoxResult.Cancel)
+                app.Main.Button10.PerformClick()
+            End Using
+            Assert.Equal("プリントはキャンセルされました。", app.Main.Label4.Text)
+            Using boxes As New Dialogs(MsgBoxResult.Ok)
+                app.Main.Button10.PerformClick()
+            End Using
+            Dim waited = 0
+            While Directory.GetFiles(folder).Length = before AndAlso waited < 200
+                Threading.Thread.Sleep(100)
+                waited += 1
+            End While
+            Assert.Equal(before + 1, Directory.GetFiles(folder).Length)
+        End Using
+    End Sub
+
+End Class
