@@ -9,6 +9,21 @@ Public Class LoginTests
             Assert.False(Application.OpenForms.OfType(Of Form2)().Any(), "the login form closes")
             app.Open("全体情報\ユーザ情報")
             Assert.Contains(App.Rows(app.Main.ListView3), Function(r) r.Contains("SCOTT"))
+            Using boxes As New Dialogs()
+                app.Main.MenuItem5.PerformClick()
+                Assert.Contains("ユーザ名 : SYSTEM ,  接続文字列 : ORCL", boxes.Text)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoggingInAgainAsksFirstAndCancelKeepsTheSession()
+        Using app As New App(), boxes As New Dialogs(MsgBoxResult.Cancel, MsgBoxResult.Ok)
+            app.Main.MenuItem3.PerformClick()
+            Assert.Contains("ログインをし直しますか", boxes.Text)
+            Assert.Contains("中止されました", boxes.Text)
+            Assert.Equal(1, LogonFlag)
+            Assert.False(Application.OpenForms.OfType(Of Form2)().Any())
         End Using
     End Sub
 

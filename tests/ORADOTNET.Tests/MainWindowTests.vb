@@ -12,4 +12,18 @@ Public Class MainWindowTests
         End Using
     End Sub
 
+    ''' <summary>終了 and closing the window both ask first; No keeps the program running.</summary>
+    <Fact>
+    Public Sub QuittingAnsweredNoKeepsTheWindow()
+        Using app As New App(), boxes As New Dialogs(MsgBoxResult.No, MsgBoxResult.No)
+            app.Main.MenuItem1.PerformClick()
+            app.Main.Close()
+            Application.DoEvents()
+            Assert.Equal(2, boxes.Seen.Count)
+            Assert.All(boxes.Seen, Sub(t) Assert.Contains("プログラムを終了します", t))
+            Assert.True(app.Main.Visible)
+            Assert.Equal(1, LogonFlag)
+        End Using
+    End Sub
+
 End Class
