@@ -26,4 +26,15 @@ Public Class MainWindowTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub HelpExplainsTheCurrentView()
+        Using app As New App()
+            app.Open("オンラインモニター")
+            app.Main.MenuItem11.PerformClick()
+            Dim help = Application.OpenForms.OfType(Of Form3)().Single()
+            Assert.Equal("オンラインモニター解説", help.Text)
+            Assert.Contains("[計測開始]", help.TB1.Text)
+        End Using
+    End Sub
+
 End Class
