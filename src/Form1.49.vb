@@ -20,6 +20,7 @@ Partial Public Class Form1
             ' The base values are reset first and the elapsed time starts again from now. The
             ' timer is turned on only after the first reading is in place.
             Call TransferBase()
+            Call GetCurrentLib()
             InitialTime = DateTime.Now
             ProcessTime = InitialTime
             Call CurrentLibCacheMoni()
@@ -28,6 +29,7 @@ Partial Public Class Form1
             'FileIoモニター
         ElseIf AppCode = 64 Then
             Call TransferFileBase()
+            Call GetCurrentFileIO()
             InitialTime = DateTime.Now
             ProcessTime = InitialTime
             Call CurrentFileIOMoni()
@@ -36,6 +38,7 @@ Partial Public Class Form1
             'Cacheヒット率モニター
         ElseIf AppCode = 65 Then
             Call TransferHitBase()
+            Call GetCurrentHit()
             InitialTime = DateTime.Now
             ProcessTime = InitialTime
             ListView3.Items.Clear()
