@@ -37,6 +37,7 @@ Partial Public Class Form1
 		Tnametemp_count = 50
 		all_total_flag = 0
 		TableSpaceUseFlag = 0
+		ts_page = 0
 		For j = 0 To 119		'totalの初期化
 			TStotalF(j) = 0
 			TSfreeF(j) = 0

@@ -528,7 +528,7 @@ ErrorHandler:
             ' upper limit. A row that runs over the end is clipped to BlStop - Block_Id, so
             ' Block_Id 950 with BlStop 1000 stores 50 blocks.
             If Block_Id <= BlStop Then
-                If Block_Id + CStr(block) <= BlStop Then
+                If Block_Id + Blocks <= BlStop Then
                     Gra_Obj_Id(i) = Block_Id
                     Gra_Obj_Blocks(i) = Blocks
                     Gra_Obj_Name(i) = oleReader.GetValue(2)
@@ -588,7 +588,7 @@ ErrorHandler:
             Block_Id = CLng(oleReader.GetValue(0))
             Blocks = CLng(oleReader.GetValue(1))
             If Block_Id <= BlStop Then
-                If Block_Id + CStr(block) <= BlStop Then
+                If Block_Id + Blocks <= BlStop Then
                     Gra_Obj_Id(i) = Block_Id
                     Gra_Obj_Blocks(i) = Blocks
                     Gra_Obj_Name(i) = oleReader.GetValue(2)
@@ -653,7 +653,7 @@ ErrorHandler:
             Block_Id = oleReader.GetValue(0)
             Blocks = oleReader.GetValue(1)
             If Block_Id <= BlStop Then
-                If Block_Id + CStr(block) <= BlStop Then
+                If Block_Id + Blocks <= BlStop Then
                     Gra_Obj_Id(i) = Block_Id
                     Gra_Obj_Blocks(i) = Blocks
                     Gra_Obj_Name(i) = oleReader.GetValue(2)

@@ -239,7 +239,7 @@ Module Module1
     Public TotalWidth As Integer = 1000
     Public LineHi As Integer = 42
     Public SgaLineBase As Integer = 680
-    Public sgaSize(50) As Double
+    Public sgaSize(51) As Double
     Public sgaSizeOld(50) As Double
     Public sgaMinisize(50) As Double
     Public sgaMinisizeOld(50) As Double
@@ -348,11 +348,12 @@ Module Module1
     Public iFlFlag As Integer
     Public memPercent As Double
 
-    ' セッション図・プロセス図: circles step by 2 between 14 and 42.
+    ' セッション図・プロセス図: circles step by 2 between 14 and 42; graph type 1 is the ellipse
+    ' (楕円描画) that 描画開始 draws first, 2 the flat layout (平面描画).
     Public SessionCircSize As Integer = 28
     Public ProcessCircSize As Integer = 28
-    Public SessionGraphType As Integer
-    Public ProcessGraphType As Integer
+    Public SessionGraphType As Integer = 1
+    Public ProcessGraphType As Integer = 1
     Public SessionBGFlag As Integer
     Public ProcessBGFlag As Integer
     Public SessionUserCount As Integer
