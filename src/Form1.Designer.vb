@@ -199,7 +199,7 @@ Partial Class Form1
         '
         Me.PictureBox1.BackColor = System.Drawing.Color.White
         Me.PictureBox1.Location = New System.Drawing.Point(0, 56)
-        Me.PictureBox1.Size = New System.Drawing.Size(1270, 936)
+        Me.PictureBox1.Size = New System.Drawing.Size(1270, 1200)
         '
         'Timer1, Timer2
         '
