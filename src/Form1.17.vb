@@ -30,6 +30,7 @@ Partial Public Class Form1
         Dim DL As Integer
         Dim S0 As New SQLClass()
         SCnt = 0
+        If Mc1.LoginCheck() = 0 Then Exit Sub
 
         If DispSize = 1 Then '画面サイズが大きい時(17インチ画面)のフォントサイズによるサイズ補正用
             DL = 25

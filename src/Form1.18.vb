@@ -305,7 +305,7 @@ Partial Public Class Form1
         ListView3.Height = PrintKoumoku * (EndY + 1) / 10 + 24
         ListView4.Height = PrintKoumoku * (EndY + 1) / 10 + 24
 
-        mess2 = "登録ユーザー数 : " & k
+        mess2 = "登録ユーザー数 : " & (k - 1)
 
         Label2.Top = 20
         Label2.Left = 290
