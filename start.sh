@@ -6,7 +6,7 @@ cd "$(dirname "$0")"
 sh scripts/setup.sh
 dotnet build src/ORADOTNET.vbproj
 cd src/bin/Debug/net48
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=ja_JP.UTF-8
 if [ -n "$DISPLAY" ]; then
     exec mono ORADOTNET.exe
 else
