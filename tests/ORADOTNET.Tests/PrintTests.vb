@@ -67,4 +67,22 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ''' <summary>ページ設定 edits the document's margins, and the page is drawn inside them.</summary>
+    <Fact>
+    Public Sub TheMarginsFromPageSetupMoveThePage()
+        Using app As New App()
+            app.Open("全体情報\Oracle基本情報")
+            Using boxes As New Dialogs(MsgBoxResult.Ok)
+                app.Main.Button9.PerformClick()
+                Assert.Single(boxes.Seen)
+            End Using
+            Dim settings = app.Main.PrintDocument1.DefaultPageSettings
+            Dim before = Pages(app.Main.PrintDocument1)(0)
+            settings.Margins = New Margins(settings.Margins.Left, settings.Margins.Right, settings.Margins.Top + 100, settings.Margins.Bottom)
+            Pages(app.Main.PrintDocument1)
+            Assert.Equal(settings.Margins.Top, MarginTop)
+            Assert.False(Same(before, Pages(app.Main.PrintDocument1)(0)))
+        End Using
+    End Sub
+
 End Class
