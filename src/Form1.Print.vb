@@ -183,143 +183,11 @@ Err_Handler:
 
     ''' <summary>
     ''' Prints the ロールバック領域情報 view (AppCode 6) on A4 landscape: eleven columns from
-    ''' PrintA0 to PrintA10, 36 rows per page, over as many pages as PrintLineCount needs.
+    ''' PrintA0 to PrintA10, with the number of tablespaces as its subtitle.
     ''' </summary>
     Public Sub AppCode6Print(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        On Error GoTo subError
-
-        Dim CL As Cl1 = New Cl1
-        Dim LeftMargin As Integer
-        Dim TopMargin As Integer
-        Dim PrintLineHeight As Integer
-        Dim LineMax As Integer
-        Dim H As Integer
-        Dim P As Integer
-        Dim A As Integer
-        Dim CutLine As Integer '1ページあたりの行数
-        Dim PrintTitleWidth As Integer
-        Dim FW As Drawing.Font = New Drawing.Font("Times New Roman", 8)
-        Dim FH As Drawing.Font = New Drawing.Font("Times New Roman", 9)
-        Dim FP As Drawing.Font = New Drawing.Font("Times New Roman", 10)
-        Dim FT As Drawing.Font = New Drawing.Font("MS 明朝", 16)
-        ' Left edge of each column, relative to LeftMargin. Part(11) = 970 is the right edge of the
-        ' table.
-        Dim Part(11) As Integer
-        H = 0
-        ' The next PrintA index and the pages printed so far; both go back to 0 after the last page.
-        Static HarfLine As Integer = 0
-        Static Page6 As Integer = 0
-
-        Call CL.MarginSet(e) '印刷余白の取得
-
-        ''''カラムの設定
-        Part(0) = 0
-        Part(1) = 30
-        Part(2) = 180
-        Part(3) = 255
-        Part(4) = 323
-        Part(5) = 379
-        Part(6) = 493
-        Part(7) = 607
-        Part(8) = 709
-        Part(9) = 811
-        Part(10) = 913
-        Part(11) = 970
-
-        PrintLineHeight = 15
-        PrintTitleWidth = PrintTitle.Length * 23
-        LeftMargin = MarginLeft
-        TopMargin = MarginTop + 50
-        CutLine = 36
-
-        '罫線の太さをセット
-        Const PenThick1 As Integer = 1 '細い罫線
-        Const PenThick3 As Integer = 3 '太い罫線
-
-        '''''印刷タイトル
-        e.Graphics.DrawString(PrintTitle, FT, Brushes.Black, LeftMargin + 80, MarginTop, New StringFormat())
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick3), LeftMargin + 80, MarginTop + 25, LeftMargin + 80 + PrintTitleWidth, MarginTop + 25)
-
-        ''''副題(表領域数)と実行時間の設定
-        e.Graphics.DrawString(PrintSubTitle, FP, Brushes.Black, LeftMargin + 330, MarginTop + 6, New StringFormat())
-        e.Graphics.DrawString(PrintTime, FP, Brushes.Black, LeftMargin + 480, MarginTop + 6, New StringFormat())
-        e.Graphics.DrawString(CL.HeiseiHizuke(), FW, Brushes.Black, LeftMargin + 850, MarginTop + 24, New StringFormat())
-
-        e.Graphics.FillRectangle(Brushes.Gainsboro, LeftMargin - 3, TopMargin, Part(11) + 3, 16)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin - 1, LeftMargin + Part(11), TopMargin - 1)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin + 15, LeftMargin + Part(11), TopMargin + 15)
-
-        P = 0
-        Do ''ヘッダーの表示
-            e.Graphics.DrawString(PrintHeader(P), FH, Brushes.Black, LeftMargin + Part(P), TopMargin, New StringFormat())
-            P = P + 1
-        Loop Until P > 10
-
-        Do While H <= CutLine - 1
-
-            ''LineCountはプリントアウト件数
-            If HarfLine >= PrintLineCount Then
-                Exit Do
-            End If
-
-            TopMargin = H * PrintLineHeight + MarginTop + 50 + PrintLineHeight
-            A = TopMargin + 1
-
-            e.Graphics.DrawString(PrintA0(HarfLine), FH, Brushes.Black, LeftMargin + Part(0), A, New StringFormat())
-            e.Graphics.DrawString(PrintA1(HarfLine), FH, Brushes.Black, LeftMargin + Part(1), A, New StringFormat())
-            e.Graphics.DrawString(PrintA2(HarfLine), FH, Brushes.Black, LeftMargin + Part(2), A, New StringFormat())
-            e.Graphics.DrawString(PrintA3(HarfLine), FH, Brushes.Black, LeftMargin + Part(3), A, New StringFormat())
-            e.Graphics.DrawString(PrintA4(HarfLine), FH, Brushes.Black, LeftMargin + Part(4), A, New StringFormat())
-            e.Graphics.DrawString(PrintA5(HarfLine), FH, Brushes.Black, LeftMargin + Part(5), A, New StringFormat())
-            e.Graphics.DrawString(PrintA6(HarfLine), FH, Brushes.Black, LeftMargin + Part(6), A, New StringFormat())
-            e.Graphics.DrawString(PrintA7(HarfLine), FH, Brushes.Black, LeftMargin + Part(7), A, New StringFormat())
-            e.Graphics.DrawString(PrintA8(HarfLine), FH, Brushes.Black, LeftMargin + Part(8), A, New StringFormat())
-            e.Graphics.DrawString(PrintA9(HarfLine), FH, Brushes.Black, LeftMargin + Part(9), A, New StringFormat())
-            e.Graphics.DrawString(PrintA10(HarfLine), FH, Brushes.Black, LeftMargin + Part(10), A, New StringFormat())
-            e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin + PrintLineHeight, LeftMargin + Part(11), TopMargin + PrintLineHeight)
-
-            H = H + 1
-            HarfLine = HarfLine + 1
-
-        Loop
-
-        ' The vertical rules stop under the last row drawn on this page.
-        A = MarginTop + 48
-        LineMax = (H * PrintLineHeight) + MarginTop + 50 + PrintLineHeight
-        GeneralLine(LeftMargin, A, LineMax, 12, Part, e)
-
-        ''''タイトル
-        Dim LeftPosi As Integer
-        LeftPosi = LeftMargin + 360
-
-        ' The footer title stays below a full 36-row table: MarginTop + 620.
-        A = MarginTop + ((CutLine + 1) * PrintLineHeight) + 65
-        DocGraDrvTitle(LeftPosi, A, e)
-        Page6 = Page6 + 1
-
-        A = MarginTop + (37 * PrintLineHeight) + 65 + (4 * PrintLineHeight)
-        e.Graphics.DrawString("ページ : " & Page6, FW, Brushes.Black, LeftMargin + 400, A)
-
-        If HarfLine < PrintLineCount Then
-            ''ページ切替中のため改ページ
-            e.HasMorePages = True
-        Else
-            ''全ページ印刷完了
-            e.HasMorePages = False
-            Page6 = 0
-            HarfLine = 0
-        End If
-
-        FW.Dispose()
-        FH.Dispose()
-        FP.Dispose()
-        FT.Dispose()
-
-        Exit Sub
-        'このプロシージャ内でエラーがあった時にはエラーダイヤログボックスを表示して対応の処理を行う
-subError:
-        MsgBox(Err.Number & ":" & Err.Description)
-
+        ' カラムの設定: Part(11) = 970 is the right edge of the table.
+        PrintYokoTable(e, New Integer() {0, 30, 180, 255, 323, 379, 493, 607, 709, 811, 913, 970}, PrintSubTitle)
     End Sub
 
 #End Region
@@ -328,10 +196,23 @@ subError:
 
     ''' <summary>
     ''' Prints the ファイル・リスト view (AppCode 7) on A4 landscape: eight columns from PrintA0 to
-    ''' PrintA7, 36 rows per page, over as many pages as PrintLineCount needs. FileList sets no
-    ''' subtitle, so the run time is shown in its place.
+    ''' PrintA7. FileList sets no subtitle, so the run time is shown in its place.
     ''' </summary>
     Public Sub AppCode7Print(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+        ' カラムの設定: Part(8) = 970 is the right edge of the table.
+        PrintYokoTable(e, New Integer() {0, 30, 175, 465, 580, 655, 740, 840, 970}, Nothing)
+    End Sub
+
+#End Region
+
+#Region "A4横の表"
+
+    ''' <summary>
+    ''' Draws one A4 landscape page of a table: a column from PrintA0 onward at each left edge in
+    ''' Part (its last entry is the table's right edge), under PrintHeader, 36 rows per page, over as
+    ''' many pages as PrintLineCount needs. SubTitle, when given, goes before the run time.
+    ''' </summary>
+    Private Sub PrintYokoTable(ByVal e As System.Drawing.Printing.PrintPageEventArgs, ByVal Part() As Integer, ByVal SubTitle As String)
         On Error GoTo subError
 
         Dim CL As Cl1 = New Cl1
@@ -348,26 +229,15 @@ subError:
         Dim FH As Drawing.Font = New Drawing.Font("Times New Roman", 9)
         Dim FP As Drawing.Font = New Drawing.Font("Times New Roman", 10)
         Dim FT As Drawing.Font = New Drawing.Font("MS 明朝", 16)
-        ' Left edge of each column, relative to LeftMargin. Part(8) = 970 is the right edge of the
-        ' table.
-        Dim Part(8) As Integer
+        Dim Columns As String()() = {PrintA0, PrintA1, PrintA2, PrintA3, PrintA4, PrintA5, PrintA6, PrintA7, PrintA8, PrintA9, PrintA10}
+        Dim LastColumn As Integer = Part.Length - 2
+        Dim RightEdge As Integer = Part(Part.Length - 1)
         H = 0
         ' The next PrintA index and the pages printed so far; both go back to 0 after the last page.
         Static HarfLine As Integer = 0
-        Static Page7 As Integer = 0
+        Static PageNo As Integer = 0
 
         Call CL.MarginSet(e) '印刷余白の取得
-
-        ''''カラムの設定
-        Part(0) = 0
-        Part(1) = 30
-        Part(2) = 175
-        Part(3) = 465
-        Part(4) = 580
-        Part(5) = 655
-        Part(6) = 740
-        Part(7) = 840
-        Part(8) = 970
 
         PrintLineHeight = 15
         PrintTitleWidth = PrintTitle.Length * 23
@@ -383,19 +253,22 @@ subError:
         e.Graphics.DrawString(PrintTitle, FT, Brushes.Black, LeftMargin + 80, MarginTop, New StringFormat())
         e.Graphics.DrawLine(New Pen(Color.Black, PenThick3), LeftMargin + 80, MarginTop + 25, LeftMargin + 80 + PrintTitleWidth, MarginTop + 25)
 
-        ''''実行時間の設定
-        e.Graphics.DrawString(PrintTime, FP, Brushes.Black, LeftMargin + 330, MarginTop + 6, New StringFormat())
+        ''''副題と実行時間の設定
+        If SubTitle Is Nothing Then
+            e.Graphics.DrawString(PrintTime, FP, Brushes.Black, LeftMargin + 330, MarginTop + 6, New StringFormat())
+        Else
+            e.Graphics.DrawString(SubTitle, FP, Brushes.Black, LeftMargin + 330, MarginTop + 6, New StringFormat())
+            e.Graphics.DrawString(PrintTime, FP, Brushes.Black, LeftMargin + 480, MarginTop + 6, New StringFormat())
+        End If
         e.Graphics.DrawString(CL.HeiseiHizuke(), FW, Brushes.Black, LeftMargin + 850, MarginTop + 24, New StringFormat())
 
-        e.Graphics.FillRectangle(Brushes.Gainsboro, LeftMargin - 3, TopMargin, Part(8) + 3, 16)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin - 1, LeftMargin + Part(8), TopMargin - 1)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin + 15, LeftMargin + Part(8), TopMargin + 15)
+        e.Graphics.FillRectangle(Brushes.Gainsboro, LeftMargin - 3, TopMargin, RightEdge + 3, 16)
+        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin - 1, LeftMargin + RightEdge, TopMargin - 1)
+        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin + 15, LeftMargin + RightEdge, TopMargin + 15)
 
-        P = 0
-        Do ''ヘッダーの表示
+        For P = 0 To LastColumn ''ヘッダーの表示
             e.Graphics.DrawString(PrintHeader(P), FH, Brushes.Black, LeftMargin + Part(P), TopMargin, New StringFormat())
-            P = P + 1
-        Loop Until P > 7
+        Next
 
         Do While H <= CutLine - 1
 
@@ -407,15 +280,10 @@ subError:
             TopMargin = H * PrintLineHeight + MarginTop + 50 + PrintLineHeight
             A = TopMargin + 1
 
-            e.Graphics.DrawString(PrintA0(HarfLine), FH, Brushes.Black, LeftMargin + Part(0), A, New StringFormat())
-            e.Graphics.DrawString(PrintA1(HarfLine), FH, Brushes.Black, LeftMargin + Part(1), A, New StringFormat())
-            e.Graphics.DrawString(PrintA2(HarfLine), FH, Brushes.Black, LeftMargin + Part(2), A, New StringFormat())
-            e.Graphics.DrawString(PrintA3(HarfLine), FH, Brushes.Black, LeftMargin + Part(3), A, New StringFormat())
-            e.Graphics.DrawString(PrintA4(HarfLine), FH, Brushes.Black, LeftMargin + Part(4), A, New StringFormat())
-            e.Graphics.DrawString(PrintA5(HarfLine), FH, Brushes.Black, LeftMargin + Part(5), A, New StringFormat())
-            e.Graphics.DrawString(PrintA6(HarfLine), FH, Brushes.Black, LeftMargin + Part(6), A, New StringFormat())
-            e.Graphics.DrawString(PrintA7(HarfLine), FH, Brushes.Black, LeftMargin + Part(7), A, New StringFormat())
-            e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin + PrintLineHeight, LeftMargin + Part(8), TopMargin + PrintLineHeight)
+            For P = 0 To LastColumn
+                e.Graphics.DrawString(Columns(P)(HarfLine), FH, Brushes.Black, LeftMargin + Part(P), A, New StringFormat())
+            Next
+            e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin + PrintLineHeight, LeftMargin + RightEdge, TopMargin + PrintLineHeight)
 
             H = H + 1
             HarfLine = HarfLine + 1
@@ -425,7 +293,7 @@ subError:
         ' The vertical rules stop under the last row drawn on this page.
         A = MarginTop + 48
         LineMax = (H * PrintLineHeight) + MarginTop + 50 + PrintLineHeight
-        GeneralLine(LeftMargin, A, LineMax, 9, Part, e)
+        GeneralLine(LeftMargin, A, LineMax, Part.Length, Part, e)
 
         ''''タイトル
         Dim LeftPosi As Integer
@@ -434,10 +302,10 @@ subError:
         ' The footer title stays below a full 36-row table: MarginTop + 620.
         A = MarginTop + ((CutLine + 1) * PrintLineHeight) + 65
         DocGraDrvTitle(LeftPosi, A, e)
-        Page7 = Page7 + 1
+        PageNo = PageNo + 1
 
         A = MarginTop + (37 * PrintLineHeight) + 65 + (4 * PrintLineHeight)
-        e.Graphics.DrawString("ページ : " & Page7, FW, Brushes.Black, LeftMargin + 400, A)
+        e.Graphics.DrawString("ページ : " & PageNo, FW, Brushes.Black, LeftMargin + 400, A)
 
         If HarfLine < PrintLineCount Then
             ''ページ切替中のため改ページ
@@ -445,7 +313,7 @@ subError:
         Else
             ''全ページ印刷完了
             e.HasMorePages = False
-            Page7 = 0
+            PageNo = 0
             HarfLine = 0
         End If
 
