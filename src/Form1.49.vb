@@ -139,7 +139,7 @@ Partial Public Class Form1
             ProcessTime = InitialTime
             Call CacheStartSet()
             Call SubCurrentHitCG()
-            Timer1.Enabled = True
+            Timer2.Enabled = True
             Label4.Text = "データはリセットして再計測を開始しました。"
             'FileIo　強制再取得・再描画
         ElseIf AppCode = 86 Then
@@ -153,7 +153,7 @@ Partial Public Class Form1
             ProcessTime = InitialTime
             Call FileIoStartSet()
             Call FileIoDispRD()
-            Timer1.Enabled = True
+            Timer2.Enabled = True
             Label4.Text = "データはリセットして再計測を開始しました。"
         ElseIf AppCode = 88 Then
             'RsMonitor再描画

@@ -230,6 +230,24 @@ Public Class GraphTests
         End Using
     End Sub
 
+    ''' <summary>再計測 after 処理停止 starts again the timer that refreshes these graphs.</summary>
+    <Theory>
+    <InlineData("ｷｬｯｼｭ･ﾋｯﾄ率")>
+    <InlineData("ﾌｧｲﾙI/Oｸﾞﾗﾌ")>
+    Public Sub MeasuringAgainAfterAStopResumesTheRefresh(entry As String)
+        Using app As New App(), boxes As New Dialogs()
+            app.Open("グラフィックス\" & entry)
+            Press(app.Main.Button5)
+            Press(app.Main.Button8)
+            Press(app.Main.Button9)
+            Assert.False(app.Main.Timer2.Enabled)
+            Press(app.Main.Button12)
+            Assert.Equal("データはリセットして再計測を開始しました。", app.Main.Label4.Text)
+            Assert.True(app.Main.Timer2.Enabled, "Timer2 refreshes the graph")
+            Assert.Equal("", boxes.Text)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheInstanceDiagramCountsItsFilesAndProcesses()
         Using app As New App(), boxes As New Dialogs()
