@@ -503,6 +503,8 @@ PrintError:
 		Result = PrintDialog1.ShowDialog()
 		' Only OK prints. Cancel reports in Label4, and any other result does nothing.
 		If Result = DialogResult.OK Then
+			' A print preview leaves its own controller on the document: print to the printer.
+			PrintDocument1.PrintController = New System.Drawing.Printing.StandardPrintController
 			PrintDocument1.Print()
 		ElseIf Result = DialogResult.Cancel Then
 			Label4.Text = "プリントはキャンセルされました。"

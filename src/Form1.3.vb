@@ -27,7 +27,9 @@ Partial Public Class Form1
         Select Case result
             '印字ボタンが押されたときの動作
             Case Windows.Forms.DialogResult.OK
+                ' A print preview leaves its own controller on the document: print to the printer.
                 ' Raises PrintDocument2.PrintPage, which picks the report by AppCode.
+                PrintDocument2.PrintController = New StandardPrintController
                 PrintDocument2.Print()
                 '印字中止ボタンを押されたときの動作
             Case Windows.Forms.DialogResult.Cancel

@@ -67,6 +67,24 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ''' <summary>ﾌﾟﾘﾝﾄｱｳﾄ after ﾌﾟﾚﾋﾞｭｰ draws the page for the printer, not for another preview.</summary>
+    <Fact>
+    Public Sub PrintOutAfterAPreviewGoesToThePrinter()
+        Using app As New App()
+            app.Open("全体情報\Oracle基本情報")
+            Dim doc = app.Main.PrintDocument1
+            Dim previews As New List(Of Boolean)
+            AddHandler doc.PrintPage, Sub(s, e) previews.Add(doc.PrintController.IsPreview)
+            Using boxes As New Dialogs()
+                app.Main.Button8.PerformClick()
+            End Using
+            Using boxes As New Dialogs(MsgBoxResult.Ok)
+                app.Main.Button10.PerformClick()
+            End Using
+            Assert.Equal({True, False}, previews.Distinct().ToArray())
+        End Using
+    End Sub
+
     ''' <summary>ページ設定 edits the document's margins, and the page is drawn inside them.</summary>
     <Fact>
     Public Sub TheMarginsFromPageSetupMoveThePage()
