@@ -134,10 +134,10 @@ Partial Class Form1
             b.Visible = False
         Next
         Me.Label3.Location = New System.Drawing.Point(910, 6)
-        Me.Label3.Size = New System.Drawing.Size(360, 20)
+        Me.Label3.Size = New System.Drawing.Size(346, 20)
         Me.Label3.Font = New System.Drawing.Font("ＭＳ ゴシック", 11.0!, System.Drawing.FontStyle.Bold)
         Me.Label4.Location = New System.Drawing.Point(850, 34)
-        Me.Label4.Size = New System.Drawing.Size(420, 20)
+        Me.Label4.Size = New System.Drawing.Size(391, 20)
         Me.Label4.ForeColor = System.Drawing.Color.DarkRed
         '
         'TreeView1
@@ -149,7 +149,7 @@ Partial Class Form1
         '
         Me.Panel1.AutoScroll = True
         Me.Panel1.Location = New System.Drawing.Point(146, 56)
-        Me.Panel1.Size = New System.Drawing.Size(1124, 936)
+        Me.Panel1.Size = New System.Drawing.Size(1110, 936)
         Me.Panel1.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label1, Me.Label2, Me.Label5, Me.Label6, Me.Label7, Me.ListView1, Me.ListView2, Me.ListView3, Me.ListView4, Me.ProgressBar1, Me.RadioButton1, Me.RadioButton2, Me.ComboBox3, Me.ComboBox4, Me.TextBox1, Me.Button1, Me.Button2, Me.Button3})
         Me.Label1.Location = New System.Drawing.Point(40, 16)
         Me.Label1.AutoSize = True
@@ -199,7 +199,7 @@ Partial Class Form1
         '
         Me.PictureBox1.BackColor = System.Drawing.Color.White
         Me.PictureBox1.Location = New System.Drawing.Point(0, 56)
-        Me.PictureBox1.Size = New System.Drawing.Size(1270, 1200)
+        Me.PictureBox1.Size = New System.Drawing.Size(1256, 1200)
         '
         'Timer1, Timer2
         '
@@ -214,7 +214,9 @@ Partial Class Form1
         '
         Me.PrintPreviewDialog1.Document = Me.PrintDocument1
         '
-        'Form1
+        'Form1: only the 1200-px PictureBox1 runs past the client area, so the form scrolls only
+        'vertically; the rest stays left of the scroll bar (x < 1256) and above y = 992, so the
+        'focused control is always in view and the form never scrolls by itself.
         '
         Me.AutoScroll = True
         Me.ClientSize = New System.Drawing.Size(1272, 992)

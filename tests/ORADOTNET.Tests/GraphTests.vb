@@ -302,6 +302,24 @@ Public Class GraphTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The layout fits the window, so the form never scrolls to bring the focused tree into view:
+    ''' the toolbar stays under the menu in a report, a graph and after going back.
+    ''' </summary>
+    <Fact>
+    Public Sub TheFormDoesNotScrollByItself()
+        Using app As New App(), boxes As New Dialogs()
+            app.Main.TreeView1.Focus()
+            app.Open("全体情報\Oracle基本情報")
+            Assert.Equal(Point.Empty, app.Main.AutoScrollPosition)
+            app.Open("グラフィックス\PGAﾒﾓﾘ･ｸﾞﾗﾌ")
+            Press(app.Main.Button5)
+            Assert.Equal(Point.Empty, app.Main.AutoScrollPosition)
+            Press(app.Main.Button6)
+            Assert.Equal(Point.Empty, app.Main.AutoScrollPosition)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub GoingBackBringsBackTheTreeAndThePanel()
         Using app As New App(), boxes As New Dialogs()
