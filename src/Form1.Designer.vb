@@ -128,6 +128,7 @@ Partial Class Form1
         Me.ComboBox2.Size = New System.Drawing.Size(300, 20)
         Me.Button5.Location = New System.Drawing.Point(555, 30)
         Me.Button6.Location = New System.Drawing.Point(650, 30)
+        Me.Button6.Text = "戻る"
         Me.Button7.Location = New System.Drawing.Point(745, 30)
         For Each b As System.Windows.Forms.Button In New System.Windows.Forms.Button() {Me.Button4, Me.Button5, Me.Button6, Me.Button7, Me.Button8, Me.Button9, Me.Button10, Me.Button11, Me.Button12, Me.Button13, Me.Button14, Me.Button15, Me.Button16, Me.Button17}
             b.Size = New System.Drawing.Size(90, 24)
