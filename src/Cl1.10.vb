@@ -168,7 +168,7 @@ Partial Public Class Cl1
 
         With oSheet1
             ' Unlike the other reports, the headers are written before the data. That is fine
-            ' because the shading below never touches these cells' colour afterwards.
+            ' because the header colour is applied again after the shading below.
             For i = 1 To 7
                 .Cells(sAryNo, i + 1) = PrintHeader(i - 1)
                 .Cells(sAryNo, i + 1).Interior.ColorIndex = 20
@@ -195,6 +195,7 @@ Partial Public Class Cl1
 
         With Ob10
             .Interior.ColorIndex = 19
+            oSheet1.Range("B4:H4").Interior.ColorIndex = 20
             .Borders(12).Weight = 2
             .Borders(11).Weight = 2
             .BorderAround(6, Excel.XlBorderWeight.xlMedium)
