@@ -141,7 +141,7 @@ Partial Public Class Cl1
             .Range("B" & c63Row1Line).Font.Bold = True
             .Range("B" & c63Row1Line).Font.Underline = True
             .Range("G" & c63Row1Line).Font.Size = 9
-            .Range("G2", System.Reflection.Missing.Value).Font.Underline = True
+            .Range("G" & c63Row1Line).Font.Underline = True
             .Cells(c63Row1, 2) = PrintTitle2
             .Cells(c63Row1, 7) = PrintSubTitle2
         End With
@@ -335,7 +335,7 @@ Partial Public Class Cl1
             .Range("B" & c64Row1Line).Font.Underline = True
             ' In this export the subtitle sits in column F, the cell formatted here.
             .Range("F" & c64Row1Line).Font.Size = 9
-            .Range("G2", System.Reflection.Missing.Value).Font.Underline = True
+            .Range("F" & c64Row1Line).Font.Underline = True
             .Range("J2", System.Reflection.Missing.Value).Font.Size = 8
             .Cells(c64Row1, 2) = PrintTitle2
             .Cells(c64Row1, 6) = PrintSubTitle2
