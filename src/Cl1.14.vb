@@ -74,7 +74,7 @@ Partial Public Class Cl1
         Dim Kaigyou As String
         Kaigyou = "このﾃﾞｰﾀは,OraDotNet.exeのDocument Excel転送ﾄﾞﾗｲﾊﾞｰで自動作成したものです。"
 
-        rngTitle = xlsheet1.Range("D" & (LastA + 2).ToString)
+        rngTitle = xlsheet1.Range("C" & (LastA + 2).ToString)
         rngTitle.Font.Size = 9
         ' The note sits two rows below the last entry, leaving one blank row. With LastA 7 it goes
         ' in row 9.
