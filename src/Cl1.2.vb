@@ -31,7 +31,7 @@ Partial Public Class Cl1
 
         SQL(8) = "SELECT POOL,NAME,BYTES FROM V$SGASTAT"
 
-        SQL(9) = "SELECT NAME,DESCRIPTION FROM V$BGPROCESS WHERE PADD <> '00' "
+        SQL(9) = "SELECT NAME,DESCRIPTION FROM V$BGPROCESS WHERE PADDR <> '00' "
 
         SQL(10) = "SELECT L.group#,sequence#,member,bytes,archived,L.status "
         SQL(10) += "FROM V$log L,v$logfile LF WHERE L.group#=LF.group# "
@@ -54,8 +54,8 @@ Partial Public Class Cl1
         SQL(13) += "D.CREATION_TIME FROM "
         SQL(13) += "V$DATAFILE D,V$TABLESPACE T WHERE D.TS#=T.TS#"
 
-        SQL(14) = "SELECT NAME,VALUE FROM V$SYSSTAT WHERE NAME='SORTS (DISK)' "
-        SQL(14) += " OR NAME='sorts (momory)'"
+        SQL(14) = "SELECT NAME,VALUE FROM V$SYSSTAT WHERE NAME='sorts (disk)' "
+        SQL(14) += " OR NAME='sorts (memory)'"
 
         SQL(15) = "SELECT USERNAME,USER_ID,DEFAULT_TABLESPACE,"
         SQL(15) += "TEMPORARY_TABLESPACE,CREATED,PROFILE,ACCOUNT_STATUS "
@@ -89,12 +89,12 @@ Partial Public Class Cl1
         SQL(22) += "FL.FILE#=TS.FILE_ID ORDER BY TABLESPACE_NAME"
 
         SQL(23) = "SELECT NAME,NVL(VALUE,'UNDEF') VALUE FROM V$PARAMETER2 WHERE "
-        SQL(23) += "NAME='SPFILE'"
+        SQL(23) += "NAME='spfile'"
 
         SQL(24) = "SELECT NAME FROM V$TABLESPACE ORDER BY TS#"
 
         SQL(25) = "SELECT TABLESPACE_NAME,SUM(BYTES) BYTES FROM "
-        SQL(25) += "SYS.DBA_DATA_FILES)"
+        SQL(25) += "SYS.DBA_DATA_FILES GROUP BY TABLESPACE_NAME"
 
         ' The inner query returns two kinds of row per tablespace. Free-space rows have total 0,
         ' and data-file rows have 0 for free, largest and count, so the outer SUMs merge them into
@@ -150,8 +150,8 @@ Partial Public Class Cl1
         SQL(35) = "SELECT S.USERNAME,T.XIDUSN,N.NAME,T.UBAFIL,T.UBABLK,"
         SQL(35) += "T.USED_UBLK,T.START_TIME,T.STATUS FROM "
         SQL(35) += "V$SESSION S,V$TRANSACTION T,V$ROLLNAME N,"
-        SQL(35) += "V$ROLLSTAT S WHERE S.SADDR=T.SES_ADDR AND "
-        SQL(35) += "T.XIDUSN=N.USN"
+        SQL(35) += "V$ROLLSTAT R WHERE S.SADDR=T.SES_ADDR AND "
+        SQL(35) += "T.XIDUSN=N.USN AND N.USN=R.USN"
 
         SQL(36) = "SELECT N.USN,N.NAME,S.XACTS,S.STATUS FROM V$ROLLNAME N,"
         SQL(36) += "V$ROLLSTAT S WHERE N.NAME IN (SELECT SEGMENT_NAME "
@@ -161,7 +161,7 @@ Partial Public Class Cl1
         ' ORDER BY 1 sorts on the formatted text. Because the fields are fixed width with the year
         ' first, this matches time order within one century.
         SQL(37) = "SELECT TO_CHAR(BEGIN_TIME,'YY-MM-DD HH24:MI:SS') BEGIN_TIME,"
-        SQL(37) += "TO_CHAR(END_TIME,'YY-MM_DD HH24:MI:SS') END_TIME,"
+        SQL(37) += "TO_CHAR(END_TIME,'YY-MM-DD HH24:MI:SS') END_TIME,"
         SQL(37) += "UNDOBLKS FROM V$UNDOSTAT ORDER BY 1"
 
         SQL(38) = "SELECT N.NAME,S.EXTENTS,S.RSIZE,S.XACTS,S.STATUS FROM "
@@ -242,9 +242,9 @@ Partial Public Class Cl1
         SQL(61) = "SELECT BLOCKS FROM DBA_DATA_FILES WHERE TABLESPACE_NAME="
 
         SQL(62) = "SELECT DF.NAME,TS.NAME,PHYRDS,PHYWRTS,PHYBLKRD,"
-        SQL(62) += "PHYBLKWRT,READTIM,WRITETIM FROM V$DBFILE DF,"
+        SQL(62) += "PHYBLKWRT,READTIM,WRITETIM FROM V$DATAFILE DF,"
         SQL(62) += "V$FILESTAT FS,V$TABLESPACE TS WHERE "
-        SQL(62) += "DF.FILE#=FS.FILE# AND FS.FILE#=TS.TS# "
+        SQL(62) += "DF.FILE#=FS.FILE# AND DF.TS#=TS.TS# "
         SQL(62) += "ORDER BY DF.FILE#"
 
         SQL(63) = "SELECT NVL(USERNAME,'未定義'),NVL(SID,-1),NVL(PROGRAM,'未定義'),"
@@ -291,7 +291,7 @@ Partial Public Class Cl1
         SQL(74) = "SELECT SEGMENT_NAME,NVL(BYTES,-999),NVL(EXTENTS,-999) FROM "
         SQL(74) += "SYS.DBA_SEGMENTS WHERE (SEGMENT_TYPE='TABLE' OR "
         SQL(74) += "SEGMENT_TYPE='NESTED TABLE' OR SEGMENT_TYPE="
-        SQL(74) += "'TABLE PARTITON' OR SEGMENT_TYPE='CLUSTER') "
+        SQL(74) += "'TABLE PARTITION' OR SEGMENT_TYPE='CLUSTER') "
         SQL(74) += "AND OWNER="
 
         SQL(75) = "SELECT INDEX_NAME,INDEX_TYPE,TABLE_NAME,TABLE_OWNER,"
