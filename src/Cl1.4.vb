@@ -298,7 +298,7 @@ Partial Public Class Cl1
         Color_Table(31) = 130
         Color_Table(32) = 135
         Color_Table(33) = 139
-        Color_Table(33) = 11
+        Color_Table(34) = 11
         Color_Table(35) = 16
         Color_Table(36) = 26
         Color_Table(37) = 36
