@@ -385,13 +385,20 @@ L0:
         Dim GATU As Integer
         Dim HI As Integer
 
-        ' The era year is the Gregorian year minus 1988. It is applied to every year, with no era
-        ' boundary check.
-        NENN = Year(Today) - 1988
+        Dim ERA As String = "平成"
+
+        ' Before 1 May 2019 the era year is the Gregorian year minus 1988. From that date the
+        ' Reiwa era applies, and the era year is the Gregorian year minus 2018.
+        If Today >= New DateTime(2019, 5, 1) Then
+            ERA = "令和"
+            NENN = Year(Today) - 2018
+        Else
+            NENN = Year(Today) - 1988
+        End If
         GATU = Month(Today)
         HI = DateAndTime.Day(Today)
 
-        dateW = "平成" & NENN & "年" & GATU & "月" & HI & "日"
+        dateW = ERA & NENN & "年" & GATU & "月" & HI & "日"
         Return dateW
     End Function
 
