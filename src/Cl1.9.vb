@@ -19,9 +19,7 @@ Partial Public Class Cl1
 
         RowIndex = 4
         SaveFileName = "ﾕｰｻﾞ別ｵﾌﾞｼﾞｪｸﾄ"
-        ' From here on any failing statement is skipped and the next one runs, so a failed cell
-        ' write, delete or rename leaves the sheet partly done and no error reaches the caller.
-        On Error Resume Next
+        ' From here on a failing Excel call or data read raises to the caller.
         objApp.Visible = True
         objBook = objApp.Workbooks.Add
         objSheet1 = objBook.Sheets(1)
@@ -32,7 +30,10 @@ Partial Public Class Cl1
         objSheet3.Delete()
         ' Excel limits sheet names to 31 characters and rejects some characters; a rejected name
         ' is skipped here, and the default name stays.
-        objSheet1.Name = SaveFileName
+        Try
+            objSheet1.Name = SaveFileName
+        Catch ex As System.Runtime.InteropServices.COMException
+        End Try
 
         With objSheet1
             ' These fonts belong to the cells filled below: B2 title, F2 subtitle, L2 print time.
@@ -84,7 +85,7 @@ Partial Public Class Cl1
 
         With objSheet1
             ' Every PrintXx member must yield a value for Row 0 to PrintLineCount - 1; a failing
-            ' read leaves that cell empty.
+            ' read raises to the caller.
             For Row = 0 To PrintLineCount - 1
                 RowIndex = RowIndex + 1
                 .Cells(RowIndex, 2) = PrintA0(Row)
@@ -175,7 +176,6 @@ Partial Public Class Cl1
 
         RowIndex = 4
         SaveFileName = "ユーザロール"
-        On Error Resume Next
         objApp.Visible = True
         objBook = objApp.Workbooks.Add
         objSheet1 = objBook.Sheets(1)
@@ -273,7 +273,6 @@ Partial Public Class Cl1
 
         RowIndex = 4
         SaveFileName = Title
-        On Error Resume Next
         objApp.Visible = True
         objBook = objApp.Workbooks.Add
         objSheet1 = objBook.Sheets(1)
@@ -281,7 +280,10 @@ Partial Public Class Cl1
         objSheet3 = objBook.Sheets(3)
         objSheet2.Delete()
         objSheet3.Delete()
-        objSheet1.Name = SaveFileName
+        Try
+            objSheet1.Name = SaveFileName
+        Catch ex As System.Runtime.InteropServices.COMException
+        End Try
 
         With objSheet1
             .Range("B2").Font.Name = "ＭＳ 明朝"
