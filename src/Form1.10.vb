@@ -16,7 +16,7 @@ Partial Public Class Form1
         On Error GoTo Err_Renamed
         Dim CL1 As New Cl1
         Dim W_LINE, W_LEFT, W_TOP1, W_TOP2, CurrentX, PrevY As Integer
-        Dim f8 As New Font("Times New Romam", 8)
+        Dim f8 As New Font("Times New Roman", 8)
         Dim f9 As New Font("Times New Roman", 9)
         Dim f10 As New Font("Times New Roman", 10)
 
@@ -154,6 +154,9 @@ Partial Public Class Form1
         Exit Sub
 Err_Renamed:
         MsgBox(Err.Number & ":" & Err.Description)
+        If f8 IsNot Nothing Then f8.Dispose()
+        If f9 IsNot Nothing Then f9.Dispose()
+        If f10 IsNot Nothing Then f10.Dispose()
     End Sub
     ''' <summary>
     ''' Draws eleven vertical rules from iy1 to iy2. Each sits 3 left of a column's text x in
@@ -199,7 +202,7 @@ Err_Renamed:
 
         Dim W_LINE, W_LEFT, W_TOP1, W_TOP2, CurrentX, PrevY, B_TOP As Integer
         Dim AP(10) As Integer
-        Dim f8 As New Font("Times New Romam", 8)
+        Dim f8 As New Font("Times New Roman", 8)
         Dim f9 As New Font("Times New Roman", 9)
         Dim f10 As New Font("Times New Roman", 10)
         Dim f16 As New Font("ＭＳ　明朝", 16)
@@ -309,8 +312,9 @@ Err_Renamed:
         W_TOP1 = CurrentX + 30
 
         e.Graphics.DrawString(PrintTitle2, f16, Brushes.Black, W_LEFT + 50, W_TOP1, New StringFormat)
-        ' MojiCnt is not recalculated, so this underline and the subtitle position below follow
-        ' the length of PrintTitle, not PrintTitle2.
+        ' MojiCnt is recalculated, so this underline and the subtitle position below follow
+        ' the length of PrintTitle2.
+        MojiCnt = PrintTitle2.Length * 17
         e.Graphics.DrawLine(New Pen(Color.Black, 3), W_LEFT + 50, W_TOP1 + 25, W_LEFT + 50 + MojiCnt, W_TOP1 + 25)
         e.Graphics.DrawString(PrintSubTitle2, f10, Brushes.Black, W_LEFT + MojiCnt + 150, W_TOP1 + 5, New StringFormat)
 
@@ -403,7 +407,7 @@ Err_Renamed:
         On Error GoTo Err_Renamed
         Dim CL1 As New Cl1
 
-        Dim f8 As New Font("Times New Romam", 8)
+        Dim f8 As New Font("Times New Roman", 8)
         Dim f9 As New Font("Times New Roman", 9)
         Dim f10 As New Font("Times New Roman", 10)
         Dim i As Int32 = 0
