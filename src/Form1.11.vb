@@ -19,7 +19,7 @@ Partial Public Class Form1
 		Dim CL1Class As New Cl1    '日付計算
 
 		Dim AppKeyItems(12) As Integer
-		Dim AppFont6 As New Font("Times New Romam", 8)
+		Dim AppFont6 As New Font("Times New Roman", 8)
 		Dim AppFont7 As New Font("Times New Roman", 9)
 		Dim AppFont10 As New Font("Times New Roman", 10)
 		Dim AppFontTitle As New Font("ＭＳ　明朝", 16)
@@ -112,7 +112,7 @@ Partial Public Class Form1
 			e.Graphics.DrawString(PrintA4(SRec65A), AppFont6, Brushes.Black, CSng(LinePoint2 + AppKeyItems(4)), CSng(AppWindows121), New StringFormat)
 			e.Graphics.DrawString(PrintA5(SRec65A), AppFont6, Brushes.Black, CSng(LinePoint2 + AppKeyItems(5)), CSng(AppWindows121), New StringFormat)
 			e.Graphics.DrawString(PrintA6(SRec65A), AppFont6, Brushes.Black, CSng(LinePoint2 + AppKeyItems(6)), CSng(AppWindows121), New StringFormat)
-			e.Graphics.DrawString(PrintA7(SRec65A), AppFont6, Brushes.Black, CSng(LinePoint2 + AppKeyItems(7)), CSng(AppWindows65), New StringFormat)
+			e.Graphics.DrawString(PrintA7(SRec65A), AppFont6, Brushes.Black, CSng(LinePoint2 + AppKeyItems(7)), CSng(AppWindows121), New StringFormat)
 			e.Graphics.DrawString(PrintA8(SRec65A), AppFont6, Brushes.Black, CSng(LinePoint2 + AppKeyItems(8)), CSng(AppWindows121), New StringFormat)
 			e.Graphics.DrawString(PrintA9(SRec65A), AppFont6, Brushes.Black, CSng(LinePoint2 + AppKeyItems(9)), CSng(AppWindows121), New StringFormat)
 			e.Graphics.DrawString(PrintA10(SRec65A), AppFont6, Brushes.Black, CSng(LinePoint2 + AppKeyItems(10)), CSng(AppWindows121), New StringFormat)
@@ -149,6 +149,7 @@ Partial Public Class Form1
 		' Counters are cleared and HasMorePages is False, so each call ends the run and the next
 		' call starts again from page index 0.
 		URec65A = 0
+		SRec65A = 0
 		SRec65 = 0
 		AppFont6.Dispose()
 		AppFont7.Dispose()
@@ -158,6 +159,13 @@ Partial Public Class Form1
 ' Shows the error number and message, then the sub returns.
 ErrHandle: 
 		MsgBox(CStr(Err.Number) & ":" & Err.Description)
+		URec65A = 0
+		SRec65A = 0
+		SRec65 = 0
+		If AppFont6 IsNot Nothing Then AppFont6.Dispose()
+		If AppFont7 IsNot Nothing Then AppFont7.Dispose()
+		If AppFont10 IsNot Nothing Then AppFont10.Dispose()
+		If AppFontTitle IsNot Nothing Then AppFontTitle.Dispose()
 	End Sub
 
 
@@ -171,7 +179,7 @@ ErrHandle:
 		Dim CL1Class As New Cl1    '日付計算
 
 		Dim AppKeyItems(13) As Integer
-		Dim AppFont61 As New Font("Times New Romam", 8)
+		Dim AppFont61 As New Font("Times New Roman", 8)
 		Dim AppFont86 As New Font("Times New Roman", 9)
 		Dim AppFont110 As New Font("Times New Roman", 10)
 		Dim AppFontTitle As New Font("ＭＳ　明朝", 16)
@@ -287,6 +295,7 @@ ErrHandle:
 		e.Graphics.DrawString("ページ : " & CStr(URec66a), AppFont61, Brushes.Black, CSng(LinePoint2 + 480), CSng(AppWindows121))
 		e.HasMorePages = False
 		URec66a = 0
+		SRec66a = 0
 		SRec66 = 0
 		AppFont61.Dispose()
 		AppFont86.Dispose()
@@ -307,7 +316,7 @@ ErrHandle:
 		Dim CL1Class As New Cl1    '日付計算
 
 		Dim AppKeyItems(9) As Integer
-		Dim AppFont66 As New Font("Times New Romam", 8)
+		Dim AppFont66 As New Font("Times New Roman", 8)
 		Dim AppFont79 As New Font("Times New Roman", 9)
 		Dim AppFont102 As New Font("Times New Roman", 10)
 		Dim AppFontTitle As New Font("ＭＳ　明朝", 16)
@@ -389,7 +398,7 @@ ErrHandle:
 		' SRec67 stays below PrintLineCount only when all 36 rows held records, so this branch
 		' handles a full page.
 		If SRec67 < PrintLineCount Then
-			AppWindows121 = MarginTop + 50
+			AppWindows121 = MarginTop + 48
 			AppWindows99 = LinePoint * YUnder + MarginTop + 50 + YUnder
 			GeneralLine(LinePoint2, AppWindows121, AppWindows99, 10, AppKeyItems, e)
 
@@ -412,6 +421,10 @@ ErrHandle:
 			' full page asks for another.
 			If SRec67 <> PrintLineCount - 1 Then
 				e.HasMorePages = True
+			Else
+				URec67A = 0
+				SRec67A = 0
+				SRec67 = 0
 			End If
 		Else
 			' The data ran out on this page: close the table, end the run and clear the counters.
@@ -449,7 +462,7 @@ ErrHandle:
 	Public Sub AppCode68Print(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 		Dim CL1Class As New Cl1    '日付計算
 
-		Dim AppFont6 As New Font("Times New Romam", 8)
+		Dim AppFont6 As New Font("Times New Roman", 8)
 		Dim AppFont8 As New Font("Times New Roman", 9)
 		Dim AppFont10 As New Font("Times New Roman", 10)
 		Dim AppFontTitle As New Font("ＭＳ　明朝", 16)
@@ -487,7 +500,7 @@ ErrHandle:
 		CountLine = 36
 
 		Dim AppLength124 As Integer
-		AppLength124 = 18 * PrintTitle.Length
+		AppLength124 = 18 * PrintTitle2.Length
 		e.Graphics.DrawString(PrintTitle2, AppFontTitle, Brushes.Black, 120, CSng(MarginTop), New StringFormat) '表題
 		e.Graphics.DrawLine(New Pen(Color.Black, 3), 120, MarginTop + 25, 120 + AppLength124, MarginTop + 25)
 
@@ -533,6 +546,7 @@ ErrHandle:
 
 		' The counters are cleared here whether or not all records fitted on the page.
 		URec68A = 0
+		SRec68A = 0
 		SRec68 = 0
 		AppFont6.Dispose()
 		AppFont8.Dispose()
