@@ -26,7 +26,7 @@ Partial Public Class Form1
         Dim PosX, Leftender, PosY, startPY, endePY, W As Integer
         Dim LineCounter1 As Integer
         Dim PageWidth() As Integer
-        Dim objFont9 As New Font("Times New Romam", 8)
+        Dim objFont9 As New Font("Times New Roman", 8)
         Dim objFont As New Font("Times New Roman", 9)
         Dim objFont14 As New Font("Times New Roman", 10)
         Dim objFontTitle As New Font("ＭＳ　明朝", 16)
@@ -158,6 +158,7 @@ Partial Public Class Form1
                         PosX + 260, startPY)
         LineCount = 0
         Counter2 = 0
+        Counter = 0
 
         '確保した資源の開放
         objFont9.Dispose()
@@ -182,7 +183,7 @@ Partial Public Class Form1
         Dim startPY, endePY, W As Integer
         Dim PosY As Integer       'ベースライン
         Dim LineCounter As Integer
-        Dim objFont9 As New Font("Times New Romam", 8)
+        Dim objFont9 As New Font("Times New Roman", 8)
         Dim objFont14 As New Font("Times New Roman", 9)
         Dim objFont18 As New Font("Times New Roman", 10)
         Dim objFontTitle As New Font("ＭＳ　明朝", 16)
@@ -259,7 +260,7 @@ Partial Public Class Form1
             e.Graphics.DrawString(PrintA2(Counter), objFont14, Brushes.Black, _
                                   PosX + PageWidth(2), PosY, New StringFormat())
 
-            e.Graphics.DrawLine(New Pen(Color.Black, 1), PosX - 3, PosY + intH, PosX + PageWidth(3), PosY + intH)
+            e.Graphics.DrawLine(Pens.Black, PosX - 3, PosY + intH, PosX + PageWidth(3), PosY + intH)
 
             i += 1
             Counter += 1
@@ -292,6 +293,12 @@ Partial Public Class Form1
                 LineCount3 = 0
                 Counter = 0
             End If
+
+            '確保した資源の開放
+            objFont9.Dispose()
+            objFont14.Dispose()
+            objFont18.Dispose()
+            objFontTitle.Dispose()
         Else        ' 全行数と実際に印刷された行数が等しい時
             ' 表示領域罫線と一般的罫線処理
             startPY = MarginTop + 48
@@ -324,6 +331,10 @@ Partial Public Class Form1
 
 Err_Handler:
         MsgBox(Err.Number & ":" & Err.Description)
+        If Not objFont9 Is Nothing Then objFont9.Dispose()
+        If Not objFont14 Is Nothing Then objFont14.Dispose()
+        If Not objFont18 Is Nothing Then objFont18.Dispose()
+        If Not objFontTitle Is Nothing Then objFontTitle.Dispose()
     End Sub
 
     ''' <summary>
