@@ -315,7 +315,7 @@ errorhandle:
 			
 			k = 0
 			' Names that have no matching row from SQL(41) keep 未設定 as their instance value.
-			For k = 0 To 19
+			For k = 0 To 20
 				X1(k) = "未設定"
 			Next 
 			
@@ -429,8 +429,8 @@ errorhandle:
 			Dim cnx1 As Cl1
 			cnx1 = New Cl1
 			Dim filepath2(10) As String
-			Dim filename2(10) As String
-			Dim filebase2(10) As String
+			Dim filename2(20) As String
+			Dim filebase2(20) As String
 			Dim ichk As Integer
 			Dim strWork As String
 			Dim strWork1 As String
@@ -574,6 +574,10 @@ errorhandle:
 				If strWork2 = ":" Then
 					wk = 0
 					at = "\"
+				ElseIf InStr(strWork, "\") > 0 Then
+					at = "\"
+				Else
+					at = "/"
 				End If
 			End If
 			
