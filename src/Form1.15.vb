@@ -309,9 +309,11 @@ NextBlocks:
             ' k is the tablespace's position in WorkArray, so these arrays follow WorkArray's
             ' order.
             k = cm.GetTableSpaceNo(Gdbno, WorkArray, ii_i1)
-            tmpA(k) = Gno
-            tmpB(k) = Gused
-            tmpFileBlocks(k) = j
+            If k <> -1 Then
+                tmpA(k) = Gno
+                tmpB(k) = Gused
+                tmpFileBlocks(k) = j
+            End If
         End While
         oleReader.Close()
         oleCmd.Dispose()
@@ -407,10 +409,11 @@ ll:
                 i = i + 1
             End If
         Next
-        ' From here i is at most 58, so the height, PrintLineCount and the subtitle count all use
-        ' the capped value; e.g. 10 rows give 133 * 11 / 10 + 7 = 153.3, rounded to 153.
-        If i > 58 Then i = 58
-        ListView3.Height = CInt((itemCount * (i + 1)) / 10 + 7)
+        ' Only the visible height is limited to 58 rows, while PrintLineCount and the subtitle
+        ' count use all rows; e.g. 10 rows give 133 * 11 / 10 + 7 = 153.3, rounded to 153.
+        iCount = i
+        If iCount > 58 Then iCount = 58
+        ListView3.Height = CInt((itemCount * (iCount + 1)) / 10 + 7)
         ProcessTimeDisp()
         PrintLineCount = i
         PrintSubTitle = "表領域数 : " & CStr(i)
