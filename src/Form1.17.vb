@@ -548,7 +548,7 @@ SGAInf_Err:
                     '　容量KB
                     If (RowSizekb(colno) = 0) Then
                         SizeSt(colno) = " ------"
-                        SizeSt(colno) = RSet(RowsizeSt(colno), Cnst)
+                        SizeSt(colno) = RSet(SizeSt(colno), Cnst)
                     Else
                         SizeSt(colno) = Format(RowSizekb(colno), SizeFmt)
                         SizeSt(colno) = RSet(SizeSt(colno), Cnst)
