@@ -517,8 +517,8 @@ ReaderClose:
 
         ProcessTimeDisp()
 
-        ' R4 was capped at 63 above, so here PrintLineCount is at most 63.
-        PrintLineCount = R4
+        ' R4 was capped at 63 above, so R6, which counts every grid row, gives PrintLineCount.
+        PrintLineCount = R6
 
         'セクションボタン１の表示
         SectionButton1()
