@@ -126,6 +126,7 @@ Partial Public Class Form1
         Dim RowCount As Integer
         RowCount = 0
         RecordCount = 0
+        Try
         While oleReader.Read()
 
             Owner1(RowCount) = oleReader.GetValue(0)
@@ -156,14 +157,16 @@ Partial Public Class Form1
             End If
             WorkInt = oleReader.GetValue(10)
             ' Converts the size from blocks to KB. For example, 128 blocks * 8192 / 1024 = 1024
-            ' KB. The multiplication is done in Integer first, so it overflows at 2^31 bytes, for
-            ' example 262,144 blocks of 8192.
-            WorkInt = WorkInt * TsBlSize(i1) / 1024
+            ' KB. The multiplication is done in Long, so 2^31 bytes or more, for example 262,144
+            ' blocks of 8192, do not overflow.
+            WorkInt = CLng(WorkInt) * TsBlSize(i1) / 1024
             Ts_Size1(RowCount) = WorkInt.ToString
             RowCount = RowCount + 1
         End While
+        Finally
         oleReader.Close()
         oleCmd.Dispose()
+        End Try
         ' From here on ObjCount is the number of rows actually read, so the loop below touches
         ' only filled slots.
         ObjCount = RowCount
