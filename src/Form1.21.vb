@@ -214,10 +214,10 @@ HError:
 
             TempStr = Strings.Left(Sql10, i)
             i = Sql10.Length
-            ' Worked example: length 250 gives (249 \ 100) = 2, and 250 Mod 100 = 50 adds one, so
+            ' Worked example: length 250 gives (250 \ 100) = 2, and 250 Mod 100 = 50 adds one, so
             ' 3 display rows. Empty text gives 0 rows but still counts as a statement in
             ' HashData2.
-            wSe = (i - 1) \ wLen
+            wSe = i \ wLen
             ss3 = i Mod wLen
             If ss3 > 0 Then wSe = wSe + 1
 
