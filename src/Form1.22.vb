@@ -421,7 +421,7 @@ L0:
                             & CType(TimeValue(CDate(InitialTime)), String) _
                             & "  経過時間 : "
 
-        Dim dtTimeCal As String = criteriaspan.Hours & "時間 " _
+        Dim dtTimeCal As String = (criteriaspan.Days * 24 + criteriaspan.Hours) & "時間 " _
                     & criteriaspan.Minutes & "分 " _
                     & criteriaspan.Seconds & "秒   ﾀｲﾏｰ時間 : " _
                     & Timer1Interval & "秒"
