@@ -89,11 +89,11 @@ Partial Public Class Form1
             ListView3.Items(ix0).SubItems.Add(PrintA8(ix0))
             ix0 = ix0 + 1
             ' The limit check runs after the row is stored, so indices reach 300 before the loop
-            ' stops. The jump to Exit_While also skips the Count_FileIO, height and PrintLineCount
-            ' updates, so those keep their previous values.
+            ' stops. Leaving the loop here still runs the Count_FileIO, height and PrintLineCount
+            ' updates below.
             If ix0 > Timer1Interval Then
                 MsgBox("ファイル数が制限数 : " & CStr(Timer1Interval) & " を超えました。処理を終了します。", , "警告")
-                GoTo Exit_While
+                Exit While
             End If
         End While
         oleReader.Close()
@@ -121,8 +121,7 @@ dbErrHandler:
         'データベース・エラー発生時の処理
         MsgBox(CStr(Err.Number) & ":" & Err.Description)
 Exit_While:
-        ' This is reached both from the error handler and from the file-count limit, and the
-        ' reader is still open on either path.
+        ' This is reached from the error handler, and the reader may still be open on that path.
         If SumCountFileIO = 1 Then
             oleReader.Close()
             oleCmd.Dispose()
@@ -200,14 +199,13 @@ Exit_While:
         Label2.Visible = True
         '　↓↓現在の時点と開始時点の差を求め時分秒の形に変換
         ProcessTime = DateTime.Now
-        ' Only Hours, Minutes and Seconds are shown. Whole days are dropped, so after 24 hours the
-        ' hour count starts again from 0.
+        ' Whole days are counted into the hours, so after 24 hours the count goes on from 24.
         Dim s0 As TimeSpan = ProcessTime.Subtract(InitialTime)
         Dim WkStr3 As String
         WkStr3 = "測定開始時間 : " & CStr(TimeValue(InitialTime)) & "  " & "経過時間 : "
         ' This Timer1Interval is the form-level value, not the local file limit of 300 used in
         ' SubFileIOMoni.
-        Dim ts As String = s0.Hours & "時間 " & s0.Minutes & _
+        Dim ts As String = (s0.Days * 24 + s0.Hours) & "時間 " & s0.Minutes & _
             "分 " & s0.Seconds & "秒   " & "ﾀｲﾏｰ時間 : " & CStr(Timer1Interval) & "秒"
 
         Label2.Text = WkStr3 & ts
