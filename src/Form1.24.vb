@@ -115,7 +115,7 @@ Partial Public Class Form1
         cspan = ProcessTime.Subtract(InitialTime)
 
         cStr6 = "測定開始時間 : " & TimeValue(InitialTime) & "  経過時間 : "
-        cStr7 = cspan.Hours & "時間 " & cspan.Minutes & "分 " & cspan.Seconds & "秒   ﾀｲﾏｰ時間 : " & Timer1Interval & "秒"
+        cStr7 = (cspan.Days * 24 + cspan.Hours) & "時間 " & cspan.Minutes & "分 " & cspan.Seconds & "秒   ﾀｲﾏｰ時間 : " & Timer1Interval & "秒"
         Label2.Text = cStr6 & cStr7
         Label2.Top = 40
         Label2.Left = 350
@@ -284,8 +284,8 @@ ERR_LOCKMON:
     End Sub
 
     ''' <summary>
-    ''' There is no error handler here, so a raised error passes to the caller's handler, which is
-    ''' RockMoni's when called from there.
+    ''' A raised error closes the open reader here and is then raised again to the caller's handler,
+    ''' which is RockMoni's when called from there.
     ''' </summary>
     Public Sub SubLockMoni()    'ロック・モニター サブルーチン
 
@@ -329,6 +329,8 @@ ERR_LOCKMON:
         Dim LineMax As Integer
         Dim reader_flag As Integer
         Dim PageWidth As Integer
+
+        On Error GoTo ERR_ORACLE
 
         LineMax = 300
         reader_flag = 0
@@ -384,6 +386,11 @@ ERR_LOCKMON:
             iSecond(i) = oleReader.GetValue(6)
             iBlock(i) = oleReader.GetValue(7)
             i = i + 1
+
+            If i > LineMax Then
+                MsgBox("ロック数が制限数 : " & LineMax & " を超えました。処理を終了します。", , "警告")
+                GoTo ERR_ORACLE
+            End If
 
         Loop  'ﾚｺｰﾄﾞループ終り
 
@@ -529,6 +536,9 @@ ERR_ORACLE:
             oleReader.Close()
             oleCmd.Dispose()
             reader_flag = 0
+        End If
+        If Err.Number <> 0 Then
+            Err.Raise(Err.Number, Err.Source, Err.Description)
         End If
 
     End Sub
