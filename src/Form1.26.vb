@@ -42,6 +42,7 @@ Partial Public Class Form1
     '*    注意事項：
     '*********************************************************************
     Public Sub SubUserTable(ByVal username As String, ByVal countDim As Integer)
+        On Error GoTo L0
         Dim sqlText, tblDblkText, idxText, minextText, maxextText, incrementText, logFlag As String
         ' Upper bound countDim gives countDim+1 slots. A query returning more rows than that fails
         ' on the next index.
@@ -296,6 +297,15 @@ Partial Public Class Form1
         Label4.Text = "このデータのプリントは [A4横] です。"
         Label4.Visible = True
         ListView3.FullRowSelect = True
+
+        Return
+L0:
+        MsgBox(Err.Number & ":" & Err.Description)
+        If SelectFlag = 1 Then
+            oleReader.Close()
+            oleCmd.Dispose()
+            SelectFlag = 0
+        End If
     End Sub
 
     '*****************************************************
@@ -482,6 +492,8 @@ L0:
         Dim clX As New Cl1
         Dim gr As Graphics = PictureBox1.CreateGraphics()
         Dim pe As New Pen(Color.Blue)
+        gr.Dispose()
+        pe.Dispose()
         '1 ダイアログ表示
         If clX.LoginCheck() = 0 Then Return
 
@@ -537,8 +549,8 @@ L0:
         gr = PictureBox1.CreateGraphics()
 
         '1 駒・フォント数定義
-        FontXZ = New Font("Time New Roman", 12)
-        FontSz = New Font("Time New Roman", 11) '表題字体
+        FontXZ = New Font("Times New Roman", 12)
+        FontSz = New Font("Times New Roman", 11) '表題字体
         FontsmallZ = New Font("Times New Roman", 10)
         FontVerySmallZ = New Font("Times New Roman", 9)
         ReBeY = New System.Drawing.SolidBrush(Color.DarkBlue)
@@ -687,6 +699,7 @@ L0:
         Bgu3Z.Dispose()
         Bgu2Z.Dispose()
         RedZ.Dispose()
+        gr.Dispose()
 
     End Sub
 
