@@ -11,8 +11,8 @@ Partial Public Class Form1
         ' Drawing goes straight onto the control surface, so each label area is painted Azure
         ' before its text is drawn, covering the previous refresh's text.
         Dim gr As Graphics = PictureBox1.CreateGraphics
-        Dim f7 As New Font("Time New Roman", 11)
-        Dim fs10 As New Font("Time New Roman", 10)
+        Dim f7 As New Font("Times New Roman", 11)
+        Dim fs10 As New Font("Times New Roman", 10)
         Dim fcblue As New SolidBrush(Color.DarkBlue)
         Dim fcred As New SolidBrush(Color.Red)
         Dim fcgreen As New SolidBrush(Color.Green)
@@ -187,10 +187,10 @@ Partial Public Class Form1
 
         gr.FillRectangle(Bru(20), ix1, z24, 9, 9)
         gr.DrawRectangle(Pens.Black, ix1, z24, 9, 9)
-        gr.DrawString(name2(20), f7, fcblue, ix1 + 20, z31)
+        gr.DrawString(name2(20), f7, fcblue, ix1 + 10, z31)
         gr.FillRectangle(Bru(21), ix2, z24, 9, 9)
         gr.DrawRectangle(Pens.Black, ix2, z24, 9, 9)
-        gr.DrawString(name2(21), f7, fcblue, ix2 + 20, z31)
+        gr.DrawString(name2(21), f7, fcblue, ix2 + 10, z31)
         gr.FillRectangle(Bru(22), ix3, z24, 9, 9)
         gr.DrawRectangle(Pens.Black, ix3, z24, 9, 9)
         gr.DrawString(name2(22), f7, fcblue, ix3 + 10, z31)
@@ -315,7 +315,9 @@ Partial Public Class Form1
         Next
 
         ' Each pie slice is measured in degrees, so a slot holding 25% of total2 gets 90. If no
-        ' rows were read, total2 is zero and every share is NaN.
+        ' rows were read, the totals are set to 1 so every share is zero.
+        If total2 = 0 Then total2 = 1
+        If total3 = 0 Then total3 = 1
         For kp = 0 To 15
             mb(kp) = sgaMinisize(kp) / total2 * 360
         Next
@@ -481,6 +483,7 @@ Partial Public Class Form1
         fcred.Dispose()
         fcgreen.Dispose()
         fcblack.Dispose()
+        gr.Dispose()
 
         Call GraphTimeDisp()
     End Sub
