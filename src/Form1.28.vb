@@ -52,6 +52,7 @@ Partial Public Class Form1
             g.FillRectangle(Bru(colCode), 20, y1 + 126, haba2, y2)
 
         End If
+        g.Dispose()
     End Sub
     Public Sub SGAProcess2()
 
@@ -63,9 +64,9 @@ Partial Public Class Form1
 
         Dim PenUpDn As New Pen(Color.LightSeaGreen)
         Dim PenBase As New Pen(Color.Black)
-        Dim fontTime8 As New Font("Time New Roman", 8)
-        Dim fontTime9 As New Font("Time New Roman", 9)
-        Dim fontTime10 As New Font("Time New Roman", 10)
+        Dim fontTime8 As New Font("Times New Roman", 8)
+        Dim fontTime9 As New Font("Times New Roman", 9)
+        Dim fontTime10 As New Font("Times New Roman", 10)
 
         Dim BrushBlue As New SolidBrush(Color.DarkBlue)
         Dim BrushBlack As New SolidBrush(Color.Black)
@@ -347,6 +348,7 @@ Partial Public Class Form1
         fontTime10.Dispose()
         BrushBlue.Dispose()
         BrushBlack.Dispose()
+        g.Dispose()
 
     End Sub
     ''' <summary>
