@@ -186,6 +186,10 @@ ErrorR81:
         If Target_PageNo = " [表領域確定]ボタンを先に押す事" Then
             Label4.Text = "[表領域確定]ボタンが押されていません。"
             Beep()
+            g.Dispose()
+            Font9.Dispose()
+            Font7.Dispose()
+            Brush2.Dispose()
             Exit Sub
         End If
         ' msg1 is written into ComboBox2 when the object limit is exceeded, so later presses are
@@ -193,6 +197,10 @@ ErrorR81:
         If Target_PageNo = msg1 Then
             Label4.Text = Target_PageNo
             Beep()
+            g.Dispose()
+            Font9.Dispose()
+            Font7.Dispose()
+            Brush2.Dispose()
             Exit Sub
         End If
         '------------------------------------------------------------------
@@ -216,6 +224,10 @@ ErrorR81:
             MsgBox("表数が制限数 " & Gra_Obj_Table_Max & " を越えました。" & msg1, MsgBoxStyle.OkOnly, "警告")
             ComboBox2.Text = msg1
             Label4.Text = msg1
+            g.Dispose()
+            Font9.Dispose()
+            Font7.Dispose()
+            Brush2.Dispose()
             Exit Sub
         End If
 
@@ -263,8 +275,8 @@ ErrorR81:
                     ' St_Blk 12804 and offset 4.
                     IRec = St_Blk - (PageNo * 12800)
                     Call G_Rect_UseTabExp(IRec, TbGraphFlag, 13)
-                    St_Blk = St_Blk + 1
                 End If
+                St_Blk = St_Blk + 1
             Next
         Next
 
@@ -276,8 +288,8 @@ ErrorR81:
                 If Start_Blk <= St_Blk And St_Blk <= Stop_Blk Then
                     IRec = St_Blk - (PageNo * 12800)
                     Call G_Rect_UseTab(IRec, TbGraphFlag, Color_Sw)
-                    St_Blk = St_Blk + 1
                 End If
+                St_Blk = St_Blk + 1
             Next
         Next
         Label4.Text = Target_PageNo & "の範囲を表示しています。"
@@ -305,8 +317,8 @@ ErrorR81:
                         IRec = St_Blk - (PageNo * 12800)
                         Call G_Rect_UseTabExp(IRec, TbGraphFlag, 13)
                         Call G_Rect_BlockTb(IRec, e)
-                        St_Blk = St_Blk + 1
                     End If
+                    St_Blk = St_Blk + 1
                 Next
             Next
             '--------------------------------------------------------------------
@@ -327,14 +339,15 @@ ErrorR81:
                         IRec = St_Blk - (PageNo * 12800)
                         Call G_Rect_UseTab(IRec, TbGraphFlag, Color_Sw)
                         Call G_Rect_BlockTb(IRec, e)
-                        St_Blk = St_Blk + 1
                     End If
+                    St_Blk = St_Blk + 1
                 Next
             Next
         End If
         Font9.Dispose()
         Font7.Dispose()
         Brush2.Dispose()
+        g.Dispose()
     End Sub
     Public Sub G_TableCad()
         Dim IRec, Seg_Type, EXT As Integer
@@ -359,11 +372,13 @@ ErrorR81:
         Target_PageNo = ComboBox2.Text
         If Target_PageNo = " [表領域確定]ボタンを先に押す事" Then
             Label4.Text = "[表領域確定]ボタンが押されていません。"
+            g.Dispose()
             Exit Sub
         End If
         If Target_PageNo = msg1 Then
             Label4.Text = Target_PageNo
             Beep()
+            g.Dispose()
             Exit Sub
         End If
         '------------------------------------------------------------------
@@ -423,8 +438,8 @@ ErrorR81:
                         Color_Sw = 13
                     End If
                     Call G_Rect_UseTabExp(IRec, TbGraphFlag, Color_Sw)
-                    St_Blk = St_Blk + 1
                 End If
+                St_Blk = St_Blk + 1
             Next
         Next
 
@@ -434,6 +449,7 @@ ErrorR81:
         Font9.Dispose()
         Font7.Dispose()
         Brush2.Dispose()
+        g.Dispose()
     End Sub
     ''表名表示
     Public Sub TableNameDisp()
@@ -562,6 +578,7 @@ ErrorR81:
         Brush2.Dispose()
         Brush3.Dispose()
         Brush4.Dispose()
+        g.Dispose()
     End Sub
 
 End Class
