@@ -185,7 +185,7 @@ Error_Renamed:
                        ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         ' Draws the fixed generator footer line in 8 pt at (ix, iy). The font is disposed on every
         ' call.
-        Dim fnt As New System.Drawing.Font("Times New Romam", 8)
+        Dim fnt As New System.Drawing.Font("Times New Roman", 8)
         Dim temp As String
         temp = "*このデータは OraDotNet.exe の Document Graphics Driverに"
         temp = temp & "よって自動的出力したものです。"
@@ -205,7 +205,7 @@ Error_Renamed:
                      ByVal iy As Integer, _
                      ByVal PageNo As Integer)
 
-        Dim fnt As New System.Drawing.Font("Times New Romam", 8)
+        Dim fnt As New System.Drawing.Font("Times New Roman", 8)
         'By Text
         e.Graphics.DrawString("ページ " & PageNo, fnt, Brushes.Black, ix, iy, New StringFormat)
         fnt.Dispose()
@@ -228,9 +228,9 @@ Error_Renamed:
         Dim row, PrintLine, kk, ka, kb, kc, kd As Integer
         Dim lin As Integer
         Dim tempstr As String
-        ' The footer helpers are called on this separate Form1 instance rather than on Me.
-        Dim CurrentPage As New Form1
-        Dim fnt As New System.Drawing.Font("Times New Romam", 8)
+        ' The footer helpers are called through CurrentPage, which refers to this form.
+        Dim CurrentPage As Form1 = Me
+        Dim fnt As New System.Drawing.Font("Times New Roman", 8)
         Dim fntp As New System.Drawing.Font("Times New Roman", 9)
         Dim bg As New System.Drawing.Font("Times New Roman", 10)
         Dim hbLine As New Drawing2D.HatchBrush(Drawing2D.HatchStyle.Max, Color.Black, Color.Black)
@@ -257,10 +257,14 @@ Error_Renamed:
         ' it.
         PrintLine = 60
         'Print Title
-        e.Graphics.DrawString(PrintTitle, New System.Drawing.Font("MS 明朝", 16), Brushes.Black, _
+        Dim fntTitle As New System.Drawing.Font("MS 明朝", 16)
+        e.Graphics.DrawString(PrintTitle, fntTitle, Brushes.Black, _
             300, kk, New StringFormat)
+        fntTitle.Dispose()
         'Line1(Title Underline)
-        e.Graphics.DrawLine(New Pen(Color.Black, 3), 300, kk + 25, 500, kk + 25)
+        Dim penTitle As New Pen(Color.Black, 3)
+        e.Graphics.DrawLine(penTitle, 300, kk + 25, 500, kk + 25)
+        penTitle.Dispose()
         'Seireki (Today)
         e.Graphics.DrawString(cla.HeiseiHizuke, fnt, Brushes.Black, 650, kk + 25, New StringFormat)
 
@@ -288,7 +292,7 @@ Error_Renamed:
         'Printheaderの6行目をプリント
         e.Graphics.DrawString(PrintHeader(5), fnt, Brushes.Black, kk + 630, kb, New StringFormat)
         'Headerの文字と表の罫線とのスペースを開ける
-        e.Graphics.DrawLine(New Pen(Color.Black, 1), kk - 3, ka, kk + 685, kb)
+        e.Graphics.DrawLine(New Pen(Color.Black, 1), kk - 3, ka, kk + 685, ka)
         e.Graphics.DrawLine(New Pen(Color.Black, 1), kk - 3, ka + 16, kk + 685, ka + 16)
 
         Do While row <= PrintLine - 1
@@ -345,7 +349,13 @@ Error_Renamed:
             ' HasMorePages stays False and the document ends here without the notes footer.
             If intPageNo <> PrintLineCount - 1 Then
                 e.HasMorePages = True
+            Else
+                PrintLineStart = 0
+                PrintLinePageStart = 0
             End If
+            fnt.Dispose()
+            fntp.Dispose()
+            bg.Dispose()
         Else
             'Bottom
             kb = MarginTop + 49
@@ -385,6 +395,7 @@ Error_Renamed:
             fntp.Dispose()
             bg.Dispose()
         End If
+        hbLine.Dispose()
         Exit Sub
 Error_Renamed:
         MsgBox(CStr(Err.Number) & ":" & Err.Description)
@@ -405,7 +416,7 @@ Error_Renamed:
         Dim cla As New Cl1
         Dim by, toptitle, xp, ty, kb2, kc, kd As Integer
         Dim y2, y3 As Integer
-        Dim fnt As New System.Drawing.Font("Times New Romam", 8)
+        Dim fnt As New System.Drawing.Font("Times New Roman", 8)
         Dim fntp As New System.Drawing.Font("Times New Roman", 9)
         Dim bg As New System.Drawing.Font("Times New Roman", 10)
 
@@ -500,7 +511,7 @@ Error_Renamed:
         Dim cla As New Cl1
         Dim by, col, kk, kc, kd, xp, xp2, kd1, kb2, PrintLine As Integer
         Dim y2 As Integer
-        Dim fnt As New System.Drawing.Font("Times New Romam", 8)
+        Dim fnt As New System.Drawing.Font("Times New Roman", 8)
         Dim fntp As New System.Drawing.Font("Times New Roman", 9)
         Dim bg As New System.Drawing.Font("Times New Roman", 10)
         Dim fnttitle As New System.Drawing.Font("MS 明朝", 16)
@@ -666,15 +677,15 @@ Error_Renamed:
 
         ' Document Graphics Driver
         xp2 = xp + 350
-        ' Fixed position: MarginTop + 37 * 15 + 65 = MarginTop + 620, whatever the length of block
-        ' 2.
-        kd = MarginTop + ((kb2 + 1) * PrintLine) + 65
+        ' At least MarginTop + 37 * 15 + 65 = MarginTop + 620, and one line below the end of block
+        ' 2 when that reaches further.
+        kd = Math.Max(MarginTop + ((kb2 + 1) * PrintLine) + 65, y2 + PrintLine)
         DocGraDrvTitle(xp2, kd, e)
 
         ' Page
         PrintLinePageStart = PrintLinePageStart + 1
-        ' MarginTop + 555 + 65 + 60 = MarginTop + 680, 60 below the generator line.
-        kd = MarginTop + (37 * PrintLine) + 65 + (4 * PrintLine)
+        ' At least MarginTop + 555 + 65 + 60 = MarginTop + 680, 60 below the generator line.
+        kd = kd + (4 * PrintLine)
         e.Graphics.DrawString("ページ : " & CStr(PrintLinePageStart), fnt, Brushes.Black, xp + 430, kd)
 
         ' All Static state is cleared on every call, so each print job starts from record 0.
