@@ -102,8 +102,8 @@ Partial Public Class Form1
                                 ShowBlocks = SearchBlk - (Select_ts_Pos * 12800)
                                 G_Rect_UseTab(ShowBlocks, TbGraphFlag, Wku_State)
                                 G_Rect_BlockTb(ShowBlocks, ElmFlag)
-                                SearchBlk = SearchBlk + 1
                             End If
+                            SearchBlk = SearchBlk + 1
                         Next j
                     End If
                 Next i
@@ -128,8 +128,8 @@ Partial Public Class Form1
                                     ShowBlocks = SearchBlk - (Select_ts_Pos * 12800)
                                     G_Rect_UseTab(ShowBlocks, TbGraphFlag, 481)
                                     G_Rect_BlockTb(ShowBlocks, ElmFlag)
-                                    SearchBlk = SearchBlk + 1
                                 End If
+                                SearchBlk = SearchBlk + 1
                             Next j
                         End If
                     Next i
@@ -186,8 +186,8 @@ Partial Public Class Form1
                                 G_Rect_UseTabExp(ShowBlocks, TbGraphFlag, AppCode)
                                 G_Rect_Mini_Waku(ShowBlocks)
 
-                                SearchBlk = SearchBlk + 1
                             End If
+                            SearchBlk = SearchBlk + 1
                         Next j
                     End If
                 Next i
@@ -214,8 +214,8 @@ Partial Public Class Form1
                                     G_Rect_UseTab(ShowBlocks, TbGraphFlag, Wku_State)
                                     G_Rect_BlockTb(ShowBlocks, ElmFlag)
 
-                                    SearchBlk = SearchBlk + 1
                                 End If
+                                SearchBlk = SearchBlk + 1
                             Next j
                         End If
                     Next i
@@ -243,9 +243,15 @@ Partial Public Class Form1
         font2.Dispose()
         font3.Dispose()
         font4.Dispose()
+        g.Dispose()
         Exit Sub
 Err9:
         MsgBox(Err.Number.ToString + ":" + Err.Description)
+        If Not oleReader Is Nothing AndAlso Not oleReader.IsClosed Then
+            oleReader.Close()
+            oleCmd.Dispose()
+        End If
+        g.Dispose()
     End Sub
     '  関数　　Sub IndexCG()
     '  関数機能　　索引配置グラフの初期画面を表示する
@@ -505,13 +511,13 @@ Err9:
         If Select_ts_page = " [表領域確定]ボタンを先に押す事" Then
             Label4.Text = "[表領域確定]ボタンが押されていません。"
             Beep()
-            Exit Sub
+            GoTo Exit9
         End If
 
         If Select_ts_page = msg1 Then
             Label4.Text = Select_ts_page
             Beep()
-            Exit Sub
+            GoTo Exit9
         End If
 
         For i = 0 To page_No - 1
@@ -534,7 +540,7 @@ Err9:
             MsgBox("表数が制限数 " & Gra_Obj_Table_Max & " を越えました。" & msg1, MsgBoxStyle.OkOnly, "警告")
             ComboBox2.Text = msg1
             Label4.Text = msg1
-            Exit Sub
+            GoTo Exit9
         End If
         If TbGraphFlag = 1 Then
             g.DrawString("エクステント表示", font1, Bru(19), 3, 3)
@@ -586,8 +592,8 @@ Err9:
                 If StartPage <= SearchBlk And SearchBlk <= EndPage Then
                     ShowBlocks = SearchBlk - (Select_ts_Pos * 12800)
                     G_Rect_UseTabExp(ShowBlocks, TbGraphFlag, 13)
-                    SearchBlk = SearchBlk + 1
                 End If
+                SearchBlk = SearchBlk + 1
             Next k
         Next j
 
@@ -612,8 +618,8 @@ Err9:
                 If StartPage <= SearchBlk And SearchBlk <= EndPage Then
                     ShowBlocks = SearchBlk - (Select_ts_Pos * 12800)
                     G_Rect_UseTab(ShowBlocks, TbGraphFlag, Wku_State)
-                    SearchBlk = SearchBlk + 1
                 End If
+                SearchBlk = SearchBlk + 1
             Next k
 
         Next j
@@ -646,8 +652,8 @@ Err9:
                         ShowBlocks = SearchBlk - (Select_ts_Pos * 12800)
                         G_Rect_UseTabExp(ShowBlocks, TbGraphFlag, 13)
                         G_Rect_BlockTb(ShowBlocks, ElmFlag)
-                        SearchBlk = SearchBlk + 1
                     End If
+                    SearchBlk = SearchBlk + 1
 
                 Next k
             Next j
@@ -674,16 +680,18 @@ Err9:
                         ShowBlocks = SearchBlk - (Select_ts_Pos * 12800)
                         G_Rect_UseTab(ShowBlocks, TbGraphFlag, Wku_State)
                         G_Rect_BlockTb(ShowBlocks, ElmFlag)
-                        SearchBlk = SearchBlk + 1
                     End If
+                    SearchBlk = SearchBlk + 1
                 Next k
             Next j
         End If
 
 
+Exit9:
         font2.Dispose()
         font1.Dispose()
         br1.Dispose()
+        g.Dispose()
     End Sub
 
 End Class

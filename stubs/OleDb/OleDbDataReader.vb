@@ -19,7 +19,10 @@ Namespace Global.System.Data.OleDb
         End Function
 
         Public Sub Close()
+            IsClosed = True
         End Sub
+
+        Public Property IsClosed As Boolean
 
         Public Function GetValue(ByVal ordinal As Integer) As Object
             If position < 0 OrElse position >= rows.Count Then
