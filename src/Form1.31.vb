@@ -36,11 +36,19 @@ Partial Public Class Form1
         If page = " [表領域確定]ボタンを先に押す事" Then
             Label4.Text = " [表領域確定]ボタンが押されていません。"
             Beep()
+            Font2.Dispose()
+            Font3.Dispose()
+            SolidBrush1.Dispose()
+            Gra.Dispose()
             Exit Sub
         End If
         If page = msg1 Then
             Label4.Text = page
             Beep()
+            Font2.Dispose()
+            Font3.Dispose()
+            SolidBrush1.Dispose()
+            Gra.Dispose()
             Exit Sub
         End If
 
@@ -117,8 +125,8 @@ Partial Public Class Form1
                     End Select
                     G_Rect_UseTabExp(i2, TbGraphFlag, color)
 
-                    i = i + 1
                 End If
+                i = i + 1
             Next
 
         Next
@@ -128,6 +136,7 @@ Partial Public Class Form1
         Font2.Dispose()
         Font3.Dispose()
         SolidBrush1.Dispose()
+        Gra.Dispose()
         Exit Sub
 DbError:
         MsgBox(Err.Number & ":" & Err.Description)
@@ -391,6 +400,12 @@ DbError:
         If page = " [表領域確定]ボタンを先に押す事" Then
             Label4.Text = "[表領域確定]ボタンが押されていません。"
             Beep()
+            SolidBrush2.Dispose()
+            SolidBrush3.Dispose()
+            Font2.Dispose()
+            Font3.Dispose()
+            SolidBrush1.Dispose()
+            Gf.Dispose()
             Exit Sub
         End If
 
@@ -448,8 +463,8 @@ DbError:
                     '表示対象のセグメントナンバーがある場合
                     i2 = i - 12800 * SelectPage
                     G_Rect_Use(i2, TsGraphFlag, segTypeNo)
-                    i = i + 1
                 End If
+                i = i + 1
             Next
 
         Next
@@ -478,8 +493,8 @@ DbError:
                         i2 = i - 12800 * SelectPage
                         G_Rect_Use(i2, TsGraphFlag, segTypeNo)
                         G_Rect_Block2(i2, color, segTypeNo)
-                        i = i + 1
                     End If
+                    i = i + 1
                 Next
             Next
         End If
@@ -489,6 +504,7 @@ DbError:
         Font2.Dispose()
         Font3.Dispose()
         SolidBrush1.Dispose()
+        Gf.Dispose()
     End Sub
 
     ''' <summary>
@@ -548,6 +564,7 @@ DbError:
 
         Font2.Dispose()
         SolidBrush1.Dispose()
+        Gra.Dispose()
 
     End Sub
 
