@@ -158,11 +158,11 @@ finsh:
 		Dim tssize_view As String
 		Dim tssizegbF As Double
 		Dim tssizegb As Double
-		Dim BsmallFS5 As New Font("Time New Roman", 7)
-		Dim BsmallFS9 As New Font("Time New Roman", 9)
-		Dim BsmallFS10 As New Font("Time New Roman", 8)
+		Dim BsmallFS5 As New Font("Times New Roman", 7)
+		Dim BsmallFS9 As New Font("Times New Roman", 9)
+		Dim BsmallFS10 As New Font("Times New Roman", 8)
 		Dim BsmallFS11 As Font
-		Dim BsmallFS12 As New Font("Time New Roman", 10)
+		Dim BsmallFS12 As New Font("Times New Roman", 10)
 		Dim BlueS As New SolidBrush(Color.Lime)
 		Dim BlueS2 As New SolidBrush(Color.Red)
 		Dim BlueS1 As New SolidBrush(Color.DarkBlue)
@@ -364,6 +364,9 @@ finsh:
 		BlueS1.Dispose()
 		BlueP1.Dispose()
 		BlueP2.Dispose()
+		BlueR.Dispose()
+		BsmallFS5.Dispose()
+		g.Dispose()
 		
 		Button8.Enabled = True
 		Label4.Text = "詳しい情報が必要な場合は表領域棒グラフをヒットして下さい。"
@@ -371,7 +374,14 @@ finsh:
 		
 Check2: 
 		MsgBox(Err.Number & ":" & Err.Description)
+		DisposeAll(g, axiscorlor, black_pen, BsmallFS5, BsmallFS9, BsmallFS10, BsmallFS12, BlueS, BlueS2, BlueS1, BlueP1, BlueP2, BlueR)
 		
+	End Sub
+	
+	Private Sub DisposeAll(ByVal ParamArray items() As IDisposable)
+		For Each item As IDisposable In items
+			If item IsNot Nothing Then item.Dispose()
+		Next
 	End Sub
 
 End Class
