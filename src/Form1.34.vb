@@ -159,6 +159,8 @@ Partial Public Class Form1
         i = 0
         Do While OleReader.Read() = True
 
+            If i > UBound(ObjAry) Then ReDim Preserve ObjAry(i)
+            If i > UBound(objAryG) Then ReDim Preserve objAryG(i)
             ObjAry(i) = OleReader.GetValue(0)
             objAryG(i) = OleReader.GetValue(1)
             SumSpace = SumSpace + objAryG(i)
@@ -447,6 +449,7 @@ Partial Public Class Form1
         Pen1B.Dispose()
         Pen2.Dispose()
         Pen2B.Dispose()
+        g.Dispose()
 
         Exit Sub
 
@@ -462,6 +465,19 @@ ErrJp:
             OleCmd.Dispose()
             reccnt = 0
         End If
+
+        myFont9.Dispose()
+        myFont10.Dispose()
+        myFont14.Dispose()
+        myFont16.Dispose()
+        myBrush1.Dispose()
+        myBrush2.Dispose()
+        myBrush3.Dispose()
+        Pen1.Dispose()
+        Pen1B.Dispose()
+        Pen2.Dispose()
+        Pen2B.Dispose()
+        If g IsNot Nothing Then g.Dispose()
 
         Exit Sub
     End Sub
@@ -533,7 +549,7 @@ ErrJp:
 
         MyPen_Sub = New System.Drawing.Pen(Color.DarkGreen, 2)
 
-        Font1 = New System.Drawing.Font("Time New Roman", 9)
+        Font1 = New System.Drawing.Font("Times New Roman", 9)
         MyBrush_Text = New System.Drawing.SolidBrush(Color.Blue)
 
         ' Layout shared with CacheLine and CacheMemori: the left plot spans x 72 to 532 and the
@@ -608,12 +624,14 @@ ErrJp:
         Font1.Dispose()
         MyBrush_Text.Dispose()
         MyPen_Sub.Dispose()
+        Pen1.Dispose()
+        g.Dispose()
 
     End Sub
 
     Sub CacheStartSet()
         Dim g As System.Drawing.Graphics = Me.PictureBox1.CreateGraphics() 'グラフィックオブジェクトの作成
-        Dim myFont9 As New System.Drawing.Font("Time New Roman", 9) '場所表示用フォント
+        Dim myFont9 As New System.Drawing.Font("Times New Roman", 9) '場所表示用フォント
         Dim myBrush_T As New System.Drawing.SolidBrush(Color.Blue)
         Dim TimeText As String
 
@@ -630,6 +648,7 @@ ErrJp:
 
         myFont9.Dispose()
         myBrush_T.Dispose()
+        g.Dispose()
 
     End Sub
 
@@ -672,6 +691,7 @@ ErrJp:
 
         'ペンの解放
         Pen1.Dispose()
+        g.Dispose()
 
     End Sub
     '----------------------------------------------------------------------------------------------------
@@ -683,17 +703,17 @@ ErrJp:
         Dim G1, G2, G3, G4, G5, G6, G7, LineHeight, Range_w As Integer
         Dim SectionWidth As Single
 
-        ' Uses its own numbers: plots at x 72 to 418 and 606 to 952, rows between y 30 and 615.
+        ' Uses the layout shared with CacheHitCG: plots at x 72 to 532 and 732 to 1192, rows between y 30 and 855.
         ' For each row it paints over a 50 px label column beside each plot and a 15 px band
         ' starting 4 px below the row top inside each plot.
         G1 = 12 '---描画範囲の左側列
-        G2 = G1 + 500
-        G3 = G2 - 94
-        G4 = G2 + 94
+        G2 = G1 + 620
+        G3 = G2 - 100
+        G4 = G2 + 100
         G5 = G1 + 60
         G6 = G4 + (G3 - G5)
         G7 = 30
-        LineHeight = 615
+        LineHeight = 855
 
 
         SectionWidth = (LineHeight - G7) / countC
@@ -705,6 +725,7 @@ ErrJp:
             G.FillRectangle(Brushes.Azure, G6 + 5, a_pos_w, 50, SectionWidth)
             G.FillRectangle(Brushes.Azure, G4 + 1, a_pos_w + 4, Range_w, 15)
         Next
+        G.Dispose()
 
     End Sub
 
@@ -739,9 +760,9 @@ ErrJp:
 
         MyPen_Sub = New System.Drawing.Pen(Color.DarkGreen, 2)
 
-        Font1 = New System.Drawing.Font("Time New Roman", 10)
-        Font_L = New System.Drawing.Font("Time New Roman", 9)
-        Font_Sub = New System.Drawing.Font("Time New Roman", 8)
+        Font1 = New System.Drawing.Font("Times New Roman", 10)
+        Font_L = New System.Drawing.Font("Times New Roman", 9)
+        Font_Sub = New System.Drawing.Font("Times New Roman", 8)
 
         DataFormat = "0.0"
 
@@ -853,6 +874,7 @@ ErrJp:
         myBrush_Data3.Dispose()
         myBrush_Data_Get.Dispose()
         myBrush_Data_Hit.Dispose()
+        g.Dispose()
 
     End Sub
 
