@@ -9,8 +9,8 @@ Partial Public Class Form1
         Dim count_char As Integer
         Dim i, sx, ex, cx1, cx2, ty, by As Integer
         g = PictureBox1.CreateGraphics
-        Dim smallFont As New Font("Time New Roman", 11)
-        Dim myFont As New Font("Time New Roman", 12)
+        Dim smallFont As New Font("Times New Roman", 11)
+        Dim myFont As New Font("Times New Roman", 12)
         Dim myBrush As New System.Drawing.SolidBrush(Color.DarkBlue)
         'タイトル表示
         sx = 12
@@ -35,10 +35,11 @@ Partial Public Class Form1
         smallFont.Dispose()
         myFont.Dispose()
         myBrush.Dispose()
+        g.Dispose()
     End Sub
     Public Sub SubCurrentHitCG()
         ' Any runtime error jumps to ErrPrc, shows its number and description, and leaves the sub.
-        ' The Dispose calls below run only on the normal path.
+        ' The Dispose calls below run on both the normal path and the error path.
         On Error GoTo ErrPrc
         Dim g As Graphics
         Dim count_char As Integer
@@ -52,10 +53,10 @@ Partial Public Class Form1
         Dim figure As String = "0.000"
         myPen = New System.Drawing.Pen(Color.Black, 1)
         m_PenR = New System.Drawing.Pen(Color.DarkGreen, 2)
-        myFont1 = New Font("Time New Roman", 10)
-        myFont2 = New Font("Time New Roman", 9)
-        myFont3 = New Font("Time New Roman", 8)
-        SmallFont = New Font("Time New Roman", 7)
+        myFont1 = New Font("Times New Roman", 10)
+        myFont2 = New Font("Times New Roman", 9)
+        myFont3 = New Font("Times New Roman", 8)
+        SmallFont = New Font("Times New Roman", 7)
         'グラフから判断して必要な変数
         myBrush = New System.Drawing.SolidBrush(Color.Black)
         myBrushLG = New System.Drawing.SolidBrush(Color.LimeGreen)
@@ -243,11 +244,13 @@ Partial Public Class Form1
         Dim StrBuff As String
         Dim StrBuff2 As String
         StrBuff = "測定開始時間 : " + CStr(TimeValue(InitialTime)) + "  経過時間 : "
-        ' Hours is only the hour component, so whole days are dropped. After 25 hours the label
-        ' shows 1 hour.
-        StrBuff2 = ProcessSpan.Hours & "時間 " & ProcessSpan.Minutes & "分 " & ProcessSpan.Seconds & "秒  ﾀｲﾏｰ時間 : " & Timer2Interval & "秒"
+        ' The hour count includes whole days. After 25 hours the label shows 25 hours.
+        StrBuff2 = Int(ProcessSpan.TotalHours) & "時間 " & ProcessSpan.Minutes & "分 " & ProcessSpan.Seconds & "秒  ﾀｲﾏｰ時間 : " & Timer2Interval & "秒"
         Label4.Text = StrBuff + StrBuff2
         Label4.Visible = True
+DispPrc:
+        On Error Resume Next
+        g.Dispose()
         myPen.Dispose()
         m_PenR.Dispose()
         myFont1.Dispose()
@@ -264,6 +267,7 @@ Partial Public Class Form1
         Exit Sub
 ErrPrc:
         MsgBox(Err.Number & ":" & Err.Description)
+        Resume DispPrc
     End Sub
     Public Sub FileIoCG()
         On Error GoTo ErrPrc
@@ -311,7 +315,7 @@ ErrPrc:
         g = PictureBox1.CreateGraphics
         myPen = New System.Drawing.Pen(Color.SpringGreen, 1)
         myPenR = New System.Drawing.Pen(Color.DarkGreen, 2)
-        myFont = New Font("Time New Roman", 9)
+        myFont = New Font("Times New Roman", 9)
         myBrush = New System.Drawing.SolidBrush(Color.Blue)
         ' This must be set before FileIoRead, because the message below reports this limit.
         iFlMaxCG = 50    '表示ファイルの最大数
@@ -332,6 +336,11 @@ ErrPrc:
         ' setup or button changes.
         If CountFlCG = -1 Then
             MsgBox("ファイルの数が制限数 : " & iFlMaxCG & " を超えました。処理を終了します。", , "警告")
+            myPen.Dispose()
+            myPenR.Dispose()
+            myFont.Dispose()
+            myBrush.Dispose()
+            g.Dispose()
             Exit Sub
         End If
         dYa = (cx1 - bx) / 10
@@ -348,6 +357,7 @@ ErrPrc:
         Dim st As String
         st = "(測定時間:" & CStr(TimeValue(InitialTime)) + ")"
         g.DrawString(st, myFont, myBrush, 1080, 3)
+        g.Dispose()
         myPen.Dispose()
         myPenR.Dispose()
         myFont.Dispose()
@@ -378,8 +388,8 @@ ErrPrc:
         m_Pen2 = New System.Drawing.Pen(Color.SkyBlue)
         Dim g As Graphics
         g = PictureBox1.CreateGraphics
-        myFont2 = New Font("Time New Roman", 10)
-        myFont3 = New Font("Time New Roman", 8)
+        myFont2 = New Font("Times New Roman", 10)
+        myFont3 = New Font("Times New Roman", 8)
         myBrush = New System.Drawing.SolidBrush(Color.DarkBlue)
         myBrush2 = New System.Drawing.SolidBrush(Color.DarkGreen)
         myPen.DashStyle = Drawing2D.DashStyle.Dash
@@ -438,6 +448,8 @@ ErrPrc:
         g.DrawLine(m_Pen2, 4, dxa, bx - 6, dxa)
         g.DrawLine(m_Pen2, h + 7, dxa, 1260, dxa)
         myPen.Dispose()
+        m_Pen2.Dispose()
+        g.Dispose()
         myFont2.Dispose()
         myFont3.Dispose()
         myBrush.Dispose()
