@@ -16,8 +16,8 @@ Partial Public Class Form1
         Grf = PictureBox1.CreateGraphics()
 
         Dim Pen1 As Pen = New Pen(Color.DarkGreen, 2)
-        Dim Font1 As Font = New Font("Time New Roman", 9)
-        Dim Font2 As Font = New Font("Time New Roman", 8)
+        Dim Font1 As Font = New Font("Times New Roman", 9)
+        Dim Font2 As Font = New Font("Times New Roman", 8)
         Dim BruShBlue As SolidBrush = New SolidBrush(Color.Blue)
         Dim BruShLime As SolidBrush = New SolidBrush(Color.LimeGreen)
         Dim BruShGold As SolidBrush = New SolidBrush(Color.Gold)
@@ -141,6 +141,7 @@ Partial Public Class Form1
         BruShDarkGreen.Dispose()
         BruShDarkRed.Dispose()
         BruPechBlue.Dispose()
+        Grf.Dispose()
 
         Exit Sub
 
@@ -203,6 +204,7 @@ ErrHND:
             Grf.FillRectangle(Brushes.Azure, X7 + 3, LineSpace, 66, M_W)
             Grf.FillRectangle(Brushes.Azure, X5 + 1, LineSpace + 1, J, M_W - LineInterval)
         Next I
+        Grf.Dispose()
 
         Exit Sub
 
