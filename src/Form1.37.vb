@@ -22,11 +22,11 @@ Partial Public Class Form1
         Dim TitleFont, ValueFont, ScaleFont, ScaleFont2, ScaleFont3, ScaleFont4 As System.Drawing.Font
         Dim DrawStartX, DrawStartY, DrawSubWidth, AreaStartX, AreaStartY, ScaleStartY As Integer
         Dim AreaWidth, DrawPosY, DrawEndX, DrawEndCurrentX As Integer
-        Dim DrawBarHeight, DrawAreaLeng, DrawYLeng, DrawScale, ScaleValue As Single
+        Dim DrawBarHeight, DrawAreaLeng, DrawYLeng As Single
         Dim ReadDrawBrush, WriteDrawBrush, ReadStringBrush, WriteStringBrush, ReadCheckBrush, WriteCheckBrush, ScaleBrush As System.Drawing.SolidBrush
         Dim FramePen, BarFramePen As System.Drawing.Pen
-        Dim Scaleleng, ScaleTotal As String
-        Dim DrawAreaTotal, ReadCurrentTotal As Single
+        Dim Scaleleng, ScaleTotal, DrawScale, ScaleValue As String
+        Dim DrawAreaTotal, ReadCurrentTotal As Double
         Dim scalecode, scalecode2, ReadCodeMax, WriteCodeMax As Integer
         Dim Codemax, Codemax2, DrawMem, DrawAreaCurrentMem As Integer
         Dim TotalMem, CurrentTotalMem As Integer
@@ -36,11 +36,11 @@ Partial Public Class Form1
 
         FramePen = New Pen(Color.Black, 1)
         BarFramePen = New Pen(Color.DarkGreen, 2)
-        TitleFont = New Font("Time New Roman", 10)
-        ScaleFont = New Font("Time New Roman", 9)
-        ScaleFont2 = New Font("Time New Roman", 8)
-        ScaleFont3 = New Font("Time New Roman", 7)
-        ScaleFont4 = New Font("Time New Roman", 6)
+        TitleFont = New Font("Times New Roman", 10)
+        ScaleFont = New Font("Times New Roman", 9)
+        ScaleFont2 = New Font("Times New Roman", 8)
+        ScaleFont3 = New Font("Times New Roman", 7)
+        ScaleFont4 = New Font("Times New Roman", 6)
         ReadDrawBrush = New SolidBrush(Color.LimeGreen)
         WriteDrawBrush = New SolidBrush(Color.LightSalmon)
         ReadCheckBrush = New SolidBrush(Color.SkyBlue)
@@ -48,10 +48,10 @@ Partial Public Class Form1
         ReadStringBrush = New SolidBrush(Color.DarkGreen)
         WriteStringBrush = New SolidBrush(Color.DarkRed)
         ScaleBrush = New SolidBrush(Color.Blue)
-        ' With no files the method returns here, before the row height below divides by
-        ' Count_FileIO.
+        ' With no files the method skips to the release of the drawing objects here, before the
+        ' row height below divides by Count_FileIO.
         If Count_FileIO = 0 Then
-            Exit Sub
+            GoTo Cleanup
         End If
 
         FifthLineX1 = 2
@@ -485,17 +485,18 @@ Partial Public Class Form1
             End If
         End If
         ' ProcessTime keeps the moment of this refresh; the difference from InitialTime is the
-        ' elapsed time. TimeSpan.Hours is only the hours component, 0 to 23, so whole days do not
-        ' appear in the text.
+        ' elapsed time. Whole days are counted into the hours.
         ProcessTime = Now
         ProcessDate2 = ProcessTime.Subtract(InitialTime)
         ' The status line joins the start time, the elapsed hours, minutes and seconds, and
         ' Timer2Interval in seconds.
         Scaleleng = "測定開始時間 : " & TimeValue(CStr(InitialTime)) & "  経過時間 : "
-        ScaleTotal = ProcessDate2.Hours & "時間 " & ProcessDate2.Minutes & "分 " & ProcessDate2.Seconds & "秒  ﾀｲﾏｰ時間 : " & Timer2Interval & "秒"
+        ScaleTotal = (ProcessDate2.Days * 24 + ProcessDate2.Hours) & "時間 " & ProcessDate2.Minutes & "分 " & ProcessDate2.Seconds & "秒  ﾀｲﾏｰ時間 : " & Timer2Interval & "秒"
         Label4.Text = Scaleleng & ScaleTotal
         Label4.Visible = True
 
+Cleanup:
+        On Error Resume Next
         ' The pens, fonts and brushes are created anew on every call and released here.
         FramePen.Dispose()
         BarFramePen.Dispose()
@@ -511,14 +512,16 @@ Partial Public Class Form1
         ReadStringBrush.Dispose()
         WriteStringBrush.Dispose()
         ScaleBrush.Dispose()
+        FileIoGraph.Dispose()
 
         Exit Sub
 ' Any runtime error shows its number and description in a message box. Statements after the
-' failing one do not run, including the remaining old-value updates, so those rows compare against
-' older values on the next refresh.
+' failing one do not run, apart from the release of the drawing objects, so the remaining
+' old-value updates are skipped and those rows compare against older values on the next refresh.
 E_H:
 
         MsgBox(CStr(Err.Number) & ":" & Err.Description)
+        Resume Cleanup
     End Sub
 
 End Class
