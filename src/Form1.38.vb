@@ -21,7 +21,7 @@ Partial Public Class Form1
         ' erases it.
         G = PictureBox1.CreateGraphics
 
-        Dim ComentFont As New Font("Time New Roman", 8)
+        Dim ComentFont As New Font("Times New Roman", 8)
         Dim ComentBr1 As New SolidBrush(Color.Blue)
 
         Dim S1 As String = "( 測定開始時間:" & CStr(TimeValue(InitialTime)) & " )"
@@ -31,6 +31,7 @@ Partial Public Class Form1
 
         ComentFont.Dispose()
         ComentBr1.Dispose()
+        G.Dispose()
     End Sub
 
     ''' <summary>
@@ -331,7 +332,7 @@ Partial Public Class Form1
                     tH1 = Int(RR6 + Int(LL1 * VK2))
                     G.DrawLine(LinePen, tH1, RR7, tH1, RR7 + 5)
                     G.DrawLine(LinePen, tH1, KK2, tH1, KK2 - 5)
-                    G.DrawLine(GridPen1, tH1, RR7 + 8, tH1, KK3 - 8)
+                    G.DrawLine(GridPen1, tH1, RR7 + 8, tH1, KK2 - 8)
 
                 Next
                 G.DrawLine(GridPen1, RR3, RR7 + 8, RR3, KK3 - 8)
@@ -449,6 +450,7 @@ Partial Public Class Form1
         br4.Dispose() '###10/22
         br5.Dispose() '###10/22
         br6.Dispose() '###10/22
+        G.Dispose()
 
         'ユーザーの指定 重要３
         '/////////////////////////////////////////////////////////////
@@ -463,9 +465,26 @@ Partial Public Class Form1
 
         '///////////////////////////////////////////////////////////////
 ErrTrap:
-        ' Any runtime error ends here with its number and description. The pen, font and brush
-        ' disposal, SectionButton3_1 and the completion text are then skipped.
+        ' Any runtime error ends here with its number and description. The pens, fonts, brushes
+        ' and graphics object are released; SectionButton3_1 and the completion text are skipped.
         MsgBox(Err.Number & ":" & Err.Description)
+        DisposeIfSet(GridPen1)
+        DisposeIfSet(LinePen)
+        DisposeIfSet(CoFont)
+        DisposeIfSet(CoFont2)
+        DisposeIfSet(CoFont3)
+        DisposeIfSet(br0)
+        DisposeIfSet(br1)
+        DisposeIfSet(br2)
+        DisposeIfSet(br3)
+        DisposeIfSet(br4)
+        DisposeIfSet(br5)
+        DisposeIfSet(br6)
+        DisposeIfSet(G)
+    End Sub
+
+    Private Sub DisposeIfSet(ByVal d As IDisposable)
+        If d IsNot Nothing Then d.Dispose()
     End Sub
 
     ''' <summary>
