@@ -402,7 +402,7 @@ Partial Public Class Form1
                     dipos = CInt(grwidth_b + Int(i * dpscale))
                     pic.DrawLine(tlblpen, dipos, gt1, dipos, gt1 + 5)
                     pic.DrawLine(tlblpen, dipos, maxpt2, dipos, maxpt2 - 5)
-                    pic.DrawLine(tplpen, dipos, gt1 + 8, dipos, maxpt - 8)
+                    pic.DrawLine(tplpen, dipos, gt1 + 8, dipos, maxpt2 - 8)
                 Next
                 ' Text-column borders for the left column, measured from g2; the next group
                 ' repeats them for the right column from gt0, ending at maxpt2.
@@ -539,6 +539,7 @@ Partial Public Class Form1
         BRBrwn.Dispose()
         BRRED.Dispose()
         BRTurques.Dispose()
+        pic.Dispose()
 
         ' Runs after all drawing, so the filter buttons only appear once the chart is complete.
         SectionButton3_1()
@@ -557,7 +558,14 @@ Partial Public Class Form1
 
 ErrPGAGraph:
         MsgBox(Err.Number & ":" & Err.Description)
+        DisposeDrawing(pic, tplpen, tlblpen, ftCMD1, ftCMD2, ftCMD3, BRTab10, BRBlk, BRDnBlue, BRGRN, BRBrwn, BRRED, BRTurques)
 
+    End Sub
+
+    Private Sub DisposeDrawing(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
     Public Sub UserUseCG()
