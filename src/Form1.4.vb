@@ -41,8 +41,8 @@ Partial Public Class Form1
 
 
         H = 0
-        ' Static, so it keeps its value between calls and the next call resumes at this index
-        ' unless the data-end check has reset it.
+        ' Static, but reset to 0 at the end of each call, so every call starts from the first
+        ' entry.
         Static HarfLine As Integer = 0
 
         Static Page1 As Integer = 0
@@ -65,18 +65,21 @@ Partial Public Class Form1
         '罫線の太さをセット
         Const PenThick1 As Integer = 1 '細い罫線
         Const PenThick3 As Integer = 3 '太い罫線
+        Dim LinePen1 As Pen = New Pen(Color.Black, PenThick1)
+        Dim LinePen3 As Pen = New Pen(Color.Black, PenThick3)
+        Dim FT As Drawing.Font = New Drawing.Font("MS 明朝", 16)
 
 
         '''''印刷タイトル
         e.Graphics.DrawString(PrintTitle, _
-                New Font("MS 明朝", 16), _
+                FT, _
                 Brushes.Black, _
                 160, MarginTop, _
                 New StringFormat())
 
         ' The underline has a fixed 120 width from x 160 and does not follow the title length or
         ' LeftMargin.
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick3), 160, MarginTop + 24, 280, MarginTop + 24)
+        e.Graphics.DrawLine(LinePen3, 160, MarginTop + 24, 280, MarginTop + 24)
 
 
         e.Graphics.DrawString(CL.HeiseiHizuke(), _
@@ -88,8 +91,8 @@ Partial Public Class Form1
 
 
         e.Graphics.FillRectangle(Brushes.Gainsboro, LeftMargin - 3, TopMargin, 910, 15)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin, LeftMargin + 910, TopMargin)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin + 15, LeftMargin + 910, TopMargin + 15)
+        e.Graphics.DrawLine(LinePen1, LeftMargin - 3, TopMargin, LeftMargin + 910, TopMargin)
+        e.Graphics.DrawLine(LinePen1, LeftMargin - 3, TopMargin + 15, LeftMargin + 910, TopMargin + 15)
 
         e.Graphics.DrawString(PrintHeader(0), FH, Brushes.Black, LeftMargin, TopMargin, New StringFormat())
         e.Graphics.DrawString(PrintHeader(1), FH, Brushes.Black, LeftMargin + 30, TopMargin, New StringFormat())
@@ -127,7 +130,7 @@ Partial Public Class Form1
             e.Graphics.DrawString(PrintA8(HarfLine), FH, Brushes.Black, LeftMargin + 720, TopMargin, New StringFormat())
             e.Graphics.DrawString(PrintA9(HarfLine), FH, Brushes.Black, LeftMargin + 800, TopMargin, New StringFormat())
 
-            e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, TopMargin + 15, LeftMargin + 910, TopMargin + 15)
+            e.Graphics.DrawLine(LinePen1, LeftMargin - 3, TopMargin + 15, LeftMargin + 910, TopMargin + 15)
 
             H = H + 1
             HarfLine = HarfLine + 1
@@ -141,17 +144,17 @@ Partial Public Class Form1
 
         ' Column rules sit 3 left of each text x (30 to 27, 800 to 797). The outer edges at -3 and
         ' +910 meet the horizontal rules.
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin - 3, P, LeftMargin - 3, LineMax)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin + 27, P, LeftMargin + 27, LineMax)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin + 177, P, LeftMargin + 177, LineMax)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin + 257, P, LeftMargin + 257, LineMax)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin + 362, P, LeftMargin + 362, LineMax)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin + 447, P, LeftMargin + 447, LineMax)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin + 537, P, LeftMargin + 537, LineMax)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin + 637, P, LeftMargin + 637, LineMax)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin + 717, P, LeftMargin + 717, LineMax)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin + 797, P, LeftMargin + 797, LineMax)
-        e.Graphics.DrawLine(New Pen(Color.Black, PenThick1), LeftMargin + 910, P, LeftMargin + 910, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin - 3, P, LeftMargin - 3, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin + 27, P, LeftMargin + 27, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin + 177, P, LeftMargin + 177, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin + 257, P, LeftMargin + 257, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin + 362, P, LeftMargin + 362, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin + 447, P, LeftMargin + 447, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin + 537, P, LeftMargin + 537, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin + 637, P, LeftMargin + 637, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin + 717, P, LeftMargin + 717, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin + 797, P, LeftMargin + 797, LineMax)
+        e.Graphics.DrawLine(LinePen1, LeftMargin + 910, P, LeftMargin + 910, LineMax)
 
         ''''タイトル
         Dim LeftPosi As Integer
@@ -165,9 +168,14 @@ Partial Public Class Form1
         ' so this layout prints one page of at most 36 rows.
         Page1 = 0
         PrintLineCount1 = 0
+        HarfLine = 0
         FW.Dispose()
         FH.Dispose()
         FP.Dispose()
+        FT.Dispose()
+        hblush.Dispose()
+        LinePen1.Dispose()
+        LinePen3.Dispose()
 
         Exit Sub
         'このプロシージャ内でエラーがあった時にはエラーダイヤログボックスを表示して対応の処理を行う
@@ -237,11 +245,12 @@ subError:
         '罫線の太さをセット
         Const PenThick1 As Integer = 1 '細い罫線
         Const PenThick3 As Integer = 3 '太い罫線
+        Dim FT As Drawing.Font = New Drawing.Font("MS 明朝", 16)
 
 
         '''''印刷タイトル
         e.Graphics.DrawString(PrintTitle, _
-                New Font("MS 明朝", 16), _
+                FT, _
                 Brushes.Black, _
                 120, MarginTop, _
                 New StringFormat())
@@ -354,10 +363,13 @@ subError:
 
         Page1 = 0
         PrintLineCount1 = 0
+        HarfLine = 0
 
         FW.Dispose()
         FH.Dispose()
         FP.Dispose()
+        FT.Dispose()
+        hblush.Dispose()
 
         Exit Sub
         'このプロシージャ内でエラーがあった時にはエラーダイヤログボックスを表示して対応の処理を行う
@@ -532,6 +544,10 @@ subError:
                 PrintLineCount2 = 0
                 HarfLine = 0
             End If
+            FW.Dispose()
+            FH.Dispose()
+            FP.Dispose()
+            FT.Dispose()
 
         Else
 
