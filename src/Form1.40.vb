@@ -114,7 +114,7 @@ Partial Public Class Form1
 
                 DvStepY = NoOfPanel - HalfPanel
 
-                iFNT_F = (BdvH - SflineY - 16) / HalfPanel
+                iFNT_F = (BdvH - SflineY - 16) / NoOfPanel
                 itaka1 = iFNT_F * 0.6
                 itaka2 = iFNT_F / 5
                 itaka3 = itaka1 + itaka2 + itaka2
@@ -260,11 +260,12 @@ Partial Public Class Form1
         Fnt8T.Dispose() : Fnt8.Dispose() : Fnt9.Dispose() : Fnt10.Dispose()
         BusyoB.Dispose() : JuryoB.Dispose() : KeikakuB.Dispose()
         BikoB.Dispose() : okuribiB.Dispose() : ZureB.Dispose()
-        hB.Dispose()
+        hB.Dispose() : g.Dispose()
 
         Exit Sub
 ErrorHandler:
         MsgBox(Err.Number & ":" & Err.Description)
+        DisposeAll(g, Pa, Pa2, Fnt8T, Fnt8, Fnt9, Fnt10, BusyoB, JuryoB, KeikakuB, BikoB, okuribiB, ZureB, hB)
 
     End Sub
 End Class
