@@ -377,6 +377,7 @@ NEXTU9:
         Label4.Text = "ユーザー画面を表示しました。"
 
 
+        GM.Dispose()
         P1.Dispose()
         PS.Dispose()
         F10B.Dispose()
