@@ -14,6 +14,7 @@ Partial Public Class Form1
         Dim ContW As Integer
         Dim g As System.Drawing.Graphics
         g = PictureBox1.CreateGraphics
+        g.Dispose()
         Dim Syu320 As String
         Dim EndGyo As String
 
@@ -192,6 +193,7 @@ Partial Public Class Form1
             Dtmp = CStr(oleReader.GetValue(0))
             ' SYSTEM is kept out of Tsyu, so SYSTEM files keep flag 1 instead of 2.
             If StrComp(Dtmp, "SYSTEM") <> 0 Then
+                If kk > UBound(Tsyu) Then ReDim Preserve Tsyu(kk)
                 Tsyu(kk) = Dtmp
                 kk = kk + 1
             End If
@@ -218,7 +220,7 @@ Partial Public Class Form1
                 TsMode(k) = 1
             End If
             'Tsyu()はSYSTEMに表領域が反映されていないので、新しい処理を追記
-            For i = 0 To kk
+            For i = 0 To kk - 1
                 If StrComp(BgName(k), Tsyu(i)) = 0 Then
                     TsMode(k) = 2
                     Exit For
