@@ -24,12 +24,12 @@ Partial Public Class Form1
         Dim F5 As System.Drawing.Font
         Dim F6 As System.Drawing.Font
 
-        F1 = New System.Drawing.Font("Time New Roman", 10)
-        F2 = New System.Drawing.Font("Time New Roman", 9)
-        F3 = New System.Drawing.Font("Time New Roman", 11)
-        F4 = New System.Drawing.Font("Time New Roman", 8)
-        F6 = New System.Drawing.Font("Time New Roman", 7)
-        F5 = New System.Drawing.Font("Time New Roman", 6)
+        F1 = New System.Drawing.Font("Times New Roman", 10)
+        F2 = New System.Drawing.Font("Times New Roman", 9)
+        F3 = New System.Drawing.Font("Times New Roman", 11)
+        F4 = New System.Drawing.Font("Times New Roman", 8)
+        F6 = New System.Drawing.Font("Times New Roman", 7)
+        F5 = New System.Drawing.Font("Times New Roman", 6)
 
         Sb1 = New System.Drawing.SolidBrush(System.Drawing.Color.Blue)
         Sb2 = New System.Drawing.SolidBrush(System.Drawing.Color.OliveDrab)
@@ -227,6 +227,9 @@ Partial Public Class Form1
         g1.DrawString("・一時表領域", F4, Sb3, 350, ee)
         g1.DrawString("・その他の表領域", F4, Sb1, 430, ee)
 
+Cleanup:
+        On Error Resume Next
+        g1.Dispose()
         F1.Dispose()
         F2.Dispose()
         F3.Dispose()
@@ -243,6 +246,7 @@ Partial Public Class Form1
         Exit Sub
 Err1:
         MsgBox(Err.Number & ":" & Err.Description)
+        Resume Cleanup
     End Sub
 
     Sub SessionCG()
@@ -349,11 +353,11 @@ Err1:
         Dim F4 As System.Drawing.Font
         Dim F6 As System.Drawing.Font
 
-        F1 = New System.Drawing.Font("Time New Roman", 10)
-        F2 = New System.Drawing.Font("Time New Roman", 9)
-        F3 = New System.Drawing.Font("Time New Roman", 8)
-        F4 = New System.Drawing.Font("Time New Roman", 7)
-        F6 = New System.Drawing.Font("Time New Roman", 6)
+        F1 = New System.Drawing.Font("Times New Roman", 10)
+        F2 = New System.Drawing.Font("Times New Roman", 9)
+        F3 = New System.Drawing.Font("Times New Roman", 8)
+        F4 = New System.Drawing.Font("Times New Roman", 7)
+        F6 = New System.Drawing.Font("Times New Roman", 6)
 
         Sb1 = New System.Drawing.SolidBrush(System.Drawing.Color.Blue)
         Sb2 = New System.Drawing.SolidBrush(System.Drawing.Color.LemonChiffon)
@@ -495,6 +499,7 @@ Err1:
         F2.Dispose()
         F3.Dispose()
         F4.Dispose()
+        F6.Dispose()
         Sb1.Dispose()
         Sb2.Dispose()
         Sb3.Dispose()
@@ -503,6 +508,8 @@ Err1:
         Sb6.Dispose()
         Sb7.Dispose()
         Sb8.Dispose()
+        Sb9.Dispose()
+        g1.Dispose()
         Pn1.Dispose()
         Pn2.Dispose()
 
