@@ -34,11 +34,11 @@ Partial Public Class Form1
 
         Dim pn1 = New Pen(Color.SeaGreen, 2)
         Dim pn2 = New Pen(Color.Black, 1)
-        Dim FT10 = New System.Drawing.Font("Time New Roman", 10)
-        Dim FT9 = New System.Drawing.Font("Time New Roman", 9)
-        Dim FT8 = New System.Drawing.Font("Time New Roman", 8)
-        Dim FT7 = New System.Drawing.Font("Time New Roman", 7)
-        Dim FT6 = New System.Drawing.Font("Time New Roman", 6)
+        Dim FT10 = New System.Drawing.Font("Times New Roman", 10)
+        Dim FT9 = New System.Drawing.Font("Times New Roman", 9)
+        Dim FT8 = New System.Drawing.Font("Times New Roman", 8)
+        Dim FT7 = New System.Drawing.Font("Times New Roman", 7)
+        Dim FT6 = New System.Drawing.Font("Times New Roman", 6)
 
         Dim SBb = New System.Drawing.SolidBrush(Color.Blue)
         Dim SBg2 = New System.Drawing.SolidBrush(Color.OliveDrab)
@@ -238,6 +238,7 @@ Partial Public Class Form1
         FT9.Dispose()
         FT8.Dispose()
         FT7.Dispose()
+        FT6.Dispose()
 
         SBb.Dispose()
         SBg1.Dispose()
@@ -247,9 +248,11 @@ Partial Public Class Form1
         SBg.Dispose()
         SBk.Dispose()
         SBb2.Dispose()
+        SBy2.Dispose()
 
         pn1.Dispose()
         pn2.Dispose()
+        g.Dispose()
 
     End Sub
     '-------------------------------------------+
@@ -398,11 +401,11 @@ Partial Public Class Form1
         g = PictureBox1.CreateGraphics
         Dim pn1 = New Pen(Color.SeaGreen, 2)
         Dim pn2 = New Pen(Color.Black, 1)
-        Dim FT10 = New System.Drawing.Font("Time New Roman", 10)
-        Dim FT9 = New System.Drawing.Font("Time New Roman", 9)
-        Dim FT8 = New System.Drawing.Font("Time New Roman", 8)
-        Dim FT7 = New System.Drawing.Font("Time New Roman", 7)
-        Dim FT6 = New System.Drawing.Font("Time New Roman", 6)
+        Dim FT10 = New System.Drawing.Font("Times New Roman", 10)
+        Dim FT9 = New System.Drawing.Font("Times New Roman", 9)
+        Dim FT8 = New System.Drawing.Font("Times New Roman", 8)
+        Dim FT7 = New System.Drawing.Font("Times New Roman", 7)
+        Dim FT6 = New System.Drawing.Font("Times New Roman", 6)
 
         Dim CR1 = New System.Drawing.SolidBrush(Color.Blue)
         Dim CR2 = New System.Drawing.SolidBrush(Color.LemonChiffon)
@@ -503,9 +506,12 @@ Partial Public Class Form1
         CR6.Dispose()
         SBk1.Dispose()
         CR8.Dispose()
+        CR9.Dispose()
+        FT6.Dispose()
 
         pn1.Dispose()
         pn2.Dispose()
+        g.Dispose()
 
         Exit Sub
 ProcessCG3_Err:
