@@ -18,11 +18,11 @@ Partial Public Class Form1
         Dim penA As New Pen(Color.SeaGreen, 2)
 
         Dim penB As New Pen(Color.Black, 1)
-        Dim f6 As New Font("Time New Roman", 10)
-        Dim f9 As New Font("Time New Roman", 9)
-        Dim f8 As New Font("Time New Roman", 8)
-        Dim f7 As New Font("Time New Roman", 7)
-        Dim f6e As New Font("Time New Roman", 6)
+        Dim f6 As New Font("Times New Roman", 10)
+        Dim f9 As New Font("Times New Roman", 9)
+        Dim f8 As New Font("Times New Roman", 8)
+        Dim f7 As New Font("Times New Roman", 7)
+        Dim f6e As New Font("Times New Roman", 6)
 
         Dim sbBlue As New SolidBrush(Color.Blue)
         Dim sbOliveDrab As New SolidBrush(Color.OliveDrab)
@@ -135,10 +135,10 @@ Partial Public Class Form1
 
             Next j
 
-            ' Only a final partial row of two or more circles, or a group that never wrapped,
-            ' moves the next group down a row. A group that ends with Col of 0 or 1 after wrapping
+            ' Only a final partial row of one or more circles, or a group that never wrapped,
+            ' moves the next group down a row. A group that ends with Col of 0 after wrapping
             ' does not advance X.
-            If Col > 1 Or TopY = 0 Then
+            If Col > 0 Or TopY = 0 Then
                 X = X + 1
             End If
 
@@ -209,12 +209,15 @@ Partial Public Class Form1
         sbPaleTurquoise.Dispose()
         penA.Dispose()
         penB.Dispose()
+        f6e.Dispose()
+        sbYellow.Dispose()
+        g.Dispose()
     End Sub
 
     Public Sub TableIndexCG()
         Dim oC As New Cl1
         Dim i, j, count As Integer
-        ' This holds 301 names. Rows past index 300 raise an exception.
+        ' This starts with room for 301 names and grows when more rows arrive.
         Dim aryA(300) As String
 
         ' Leave before any control changes when LoginCheck returns 0.
@@ -236,11 +239,13 @@ Partial Public Class Form1
 
         oleCmd = New OleDbCommand(SQL(114), oleCn)
         oleReader = oleCmd.ExecuteReader
+        Try
         j = 1
         i = 0
         While oleReader.Read()
 
             ' A DBNull value in the first column cannot convert to String and throws.
+            If i > UBound(aryA) Then ReDim Preserve aryA(i * 2)
             aryA(i) = oleReader.GetValue(0)
 
             i = i + 1
@@ -256,8 +261,10 @@ Partial Public Class Form1
         For i = 0 To count - 1                    'DBからセッションユーザリストをｱｯﾌﾟ
             ComboBox1.Items.Add(aryA(i))
         Next i
+        Finally
         oleReader.Close()                        'データリーダーを閉じる
         oleCmd.Dispose()                        'コマンドの解放
+        End Try
         j = 0
     End Sub
 
