@@ -43,11 +43,11 @@ Partial Public Class Form1
         Dim wakuP6 As New SolidBrush(Color.LemonChiffon)
         Dim wakuP7 As New SolidBrush(Color.DarkGreen)
         Dim wakuP8 As New SolidBrush(Color.Blue)
-        Dim wakuP4c As New Font("Time New Roman", 10.0F)
-        Dim wakuP9 As New Font("Time New Roman", 9.0F)
-        Dim wakuP9c As New Font("Time New Roman", 8.0F)
-        Dim wakuP10c As New Font("Time New Roman", 7.0F)
-        Dim wakuP11c As New Font("Time New Roman", 6.0F)
+        Dim wakuP4c As New Font("Times New Roman", 10.0F)
+        Dim wakuP9 As New Font("Times New Roman", 9.0F)
+        Dim wakuP9c As New Font("Times New Roman", 8.0F)
+        Dim wakuP10c As New Font("Times New Roman", 7.0F)
+        Dim wakuP11c As New Font("Times New Roman", 6.0F)
 
         Dim IndName2(20) As String, col2(20, 20) As String
         Dim TabSpace2(20) As String, IndType2(20) As String, IndUniq2(20) As String
@@ -55,11 +55,12 @@ Partial Public Class Form1
         Dim INDEX_NAME1 As String, INDEX_KIND1 As String, UNIQUE_KIND1 As String
         Dim TABLESPACE_NAME As String, COLUMN_NAME1 As String, COLUMN_NAME2 As String
         Dim tabNamTmp As String, sa1 As String, sa2 As String
-        ' Holds at most 201 column names (0 to 200). A table with more columns raises
-        ' IndexOutOfRangeException in the read loop below.
+        ' Starts with room for 201 column names (0 to 200) and grows in the read loop below when
+        ' a table has more columns.
         Dim tabTmp(200) As String
         Dim PosB As Integer = 0
         Dim SgP(20) As Integer
+        Try
 
         ' Clears first so the previous table's diagram does not show through.
         Call G_Clear()
@@ -76,8 +77,12 @@ Partial Public Class Form1
         Next
         SSS = ComboBox1.Text
         tabNamTmp = ComboBox2.Text
-        ' ComboBox2 has to contain " ---" here. The table name is the text before it.
+        ' Without " ---" in ComboBox2 no table is selected and nothing is drawn. The table name is
+        ' the text before it.
         j = InStr(tabNamTmp, " ---")                        '区切り位置をJに代入
+        If j = 0 Then
+            Return
+        End If
         sa2 = Microsoft.VisualBasic.Left(tabNamTmp, j - 1)   '項目名の取出し
         ' Doubling single quotes keeps a quote inside an owner or table name from closing the SQL
         ' literal it is spliced into.
@@ -90,6 +95,7 @@ Partial Public Class Form1
         w12 = 1
         i = 0
         Do While oleReader.Read()
+            If i > UBound(tabTmp) Then ReDim Preserve tabTmp(i)
             tabTmp(i) = CStr(oleReader.GetValue(0))
             i = i + 1
         Loop
@@ -121,7 +127,7 @@ Partial Public Class Form1
         i = 0
         ' Rows arrive ordered by index name and column position, so each index's columns come in a
         ' run. A change of name starts the next slot i and resets PosB. col2 and the other arrays
-        ' hold at most 21 indexes of 21 columns each; one more raises IndexOutOfRangeException.
+        ' start with room for 21 indexes of 21 columns each and grow when more arrive.
         Do While oleReader.Read()
             INDEX_NAME1 = CStr(oleReader.GetValue(0))
             COLUMN_NAME1 = CStr(oleReader.GetValue(1))
@@ -140,6 +146,10 @@ Partial Public Class Form1
             Else
                 If IndName2(i - 1) <> INDEX_NAME1 Then
                     PosB = 0
+                    If i > UBound(IndName2) Then
+                        ReDim Preserve IndName2(i), TabSpace2(i), IndType2(i), IndUniq2(i), SgP(i)
+                        col2 = GrowCol2Rows(col2, i)
+                    End If
                     IndName2(i) = INDEX_NAME1
                     TabSpace2(i) = TABLESPACE_NAME
                     IndType2(i) = INDEX_KIND1
@@ -149,6 +159,7 @@ Partial Public Class Form1
                     PosB = PosB + 1
                     i = i + 1
                 Else
+                    If PosB > col2.GetUpperBound(1) Then ReDim Preserve col2(col2.GetUpperBound(0), PosB)
                     col2(i - 1, PosB) = COLUMN_NAME1
                     SgP(i - 1) = SgP(i - 1) + 1
                     PosB = PosB + 1
@@ -591,8 +602,23 @@ Partial Public Class Form1
         End If
 
         Call GraphTimeDisp()                    '時間表示
+        Finally
+            For Each res As IDisposable In New IDisposable() {g, wakuP1, wakuP2, wakuP1G, wakuP2G, wakuP2Ga, wakuP2Gb, wakuP2Gc, wakuP2Gd, wakuP2Ge, wakuP2Gf, wakuP3, wakuP4, wakuP5, wakuP6, wakuP7, wakuP8, wakuP4c, wakuP9, wakuP9c, wakuP10c, wakuP11c}
+                res.Dispose()
+            Next
+        End Try
 
     End Sub
+
+    Private Function GrowCol2Rows(ByVal src(,) As String, ByVal rows As Integer) As String(,)
+        Dim dst(rows, src.GetUpperBound(1)) As String
+        For r As Integer = 0 To src.GetUpperBound(0)
+            For c As Integer = 0 To src.GetUpperBound(1)
+                dst(r, c) = src(r, c)
+            Next
+        Next
+        Return dst
+    End Function
 
 
     ''' <summary>
@@ -635,6 +661,7 @@ Partial Public Class Form1
         Dim G3 As New SolidBrush(Color.Azure)
         G2.FillRectangle(G3, 0, 0, 12800, 1020)       '(G,X,Y,W,H)
         G3.Dispose()
+        G2.Dispose()
 
     End Sub
     Public Sub G_Clear2()                            ' 情報Columnクリア.
@@ -642,6 +669,7 @@ Partial Public Class Form1
         Dim G5 As New SolidBrush(Color.LemonChiffon)
         G4.FillRectangle(G5, 0, 0, 1280, 1020)       '(G,X,Y,W,H)
         G5.Dispose()
+        G4.Dispose()
 
     End Sub
 
@@ -653,6 +681,7 @@ Partial Public Class Form1
         ' at 190.
         G2.FillRectangle(G3, 4, 24, 176, 890)           'TabArea
         G3.Dispose()
+        G2.Dispose()
 
     End Sub
 
@@ -720,6 +749,7 @@ Partial Public Class Form1
         Next
         wakuP10.Dispose()
         DimC.Dispose()
+        G1.Dispose()
     End Sub
 
     ''' <summary>
@@ -742,10 +772,12 @@ Partial Public Class Form1
                 g.DrawRectangle(Pens.Black, ColX, RowY, dx, BoxDy)
                 sumBlocks = sumBlocks + 1
                 If sumBlocks = Blocks Then
+                    g.Dispose()
                     Exit Sub
                 End If
             Next
         Next
+        g.Dispose()
     End Sub
 
     Public Sub G_Rect_Block(ByVal Blocks As Integer, ByVal TsGraphFlag As Integer)          'RectTabBlocks
@@ -776,10 +808,12 @@ Partial Public Class Form1
                 g.DrawRectangle(Pens.Black, ColX, RowY, dx, BoxDy)
                 sumBlocks = sumBlocks + 1
                 If sumBlocks = Blocks Then
+                    g.Dispose()
                     Exit Sub
                 End If
             Next
         Next
+        g.Dispose()
     End Sub
 
 End Class
