@@ -56,12 +56,15 @@ Partial Public Class Form1
 
                 i = i + 1
                 If i = Blocks Then
+                    New_Br.Dispose()
+                    g.Dispose()
                     Exit Sub
                 End If
             Next my_x
         Next my_y
 
         New_Br.Dispose()
+        g.Dispose()
 
     End Sub
     ''' <summary>
@@ -110,6 +113,7 @@ Partial Public Class Form1
         If iex = 2 Then
             g.DrawLine(Pens.Black, myB, Disp_Y_Start, myB, myA)
         End If
+        g.Dispose()
 
     End Sub
     ''' <summary>
@@ -148,6 +152,7 @@ Partial Public Class Form1
         If iex = 2 Then
             g.DrawLine(Pens.Black, myB, Disp_Y_Start, myB, myA)
         End If
+        g.Dispose()
 
     End Sub
     ''' <summary>
@@ -177,6 +182,7 @@ Partial Public Class Form1
         ' Width x_koseg + 1 overlaps the next cell by one pixel, so adjacent filled cells show no
         ' gap.
         g.FillRectangle(Bru2(Color_Table(Color)), Disp_X_Start, Disp_Y_Start, x_koseg + 1, x_haba)
+        g.Dispose()
 
     End Sub
     Public Sub G_Rect_UseRb(ByVal BlockAdr As Integer, ByVal TbGraphFlag As Integer, ByVal Color As Integer)
@@ -199,6 +205,7 @@ Partial Public Class Form1
 
         ' Color indexes Bru2 directly, so it must already be a brush index, not a Color_Table key.
         g.FillRectangle(Bru2(Color), Disp_X_Start, Disp_Y_Start, x_koseg + 1, x_haba)
+        g.Dispose()
 
     End Sub
     Public Sub G_Rect_UseTabExp(ByVal BlockAdr As Integer, ByVal TbGraphFlag As Integer, ByVal Color As Integer)
@@ -220,6 +227,7 @@ Partial Public Class Form1
         Disp_X_Start = my_x * x_koseg + Disp_X_Start
 
         g.FillRectangle(Bru2(Color), Disp_X_Start, Disp_Y_Start, x_koseg + 1, x_haba)
+        g.Dispose()
 
     End Sub
     ''' <summary>
@@ -245,6 +253,7 @@ Partial Public Class Form1
         Disp_X_Start = my_x * x_koseg + Disp_X_Start
 
         g.DrawRectangle(Pens.Black, Disp_X_Start, Disp_Y_Start, x_koseg, x_haba)
+        g.Dispose()
 
     End Sub
     Public Sub G_Rect_Use(ByVal BlockAdr As Integer, ByVal TsGraphFlag As Integer, ByVal seg_type_code As Integer)
@@ -281,6 +290,7 @@ Partial Public Class Form1
         Else
             g.FillRectangle(Bru(seg_type_code - 1), Disp_X_Start, Disp_Y_Start, x_koseg + 1, x_haba)
         End If
+        g.Dispose()
 
     End Sub
     ''' <summary>
@@ -326,6 +336,8 @@ Partial Public Class Form1
         Disp_X_Start = my_x * x_koseg + Disp_X_Start
 
         g.FillRectangle(Bru(23), Disp_X_Start, Disp_Y_Start, x_koseg, x_haba)
+        New_Br.Dispose()
+        g.Dispose()
 
     End Sub
     ''' <summary>
@@ -348,7 +360,8 @@ Partial Public Class Form1
 
         ' Assigning the bitmap replaces whatever image PictureBox1 was showing.
         PictureBox1.Image = myBitmap
-        PictureBox1.Image.Save("SGA.bmp")
+        PictureBox1.Image.Save("SGA.bmp", System.Drawing.Imaging.ImageFormat.Bmp)
+        g.Dispose()
 
     End Sub
 
@@ -364,6 +377,7 @@ Partial Public Class Form1
             SubSession()
             Label4.Text = "データを更新しました。"
             Beep()
+            RemoveHandler Button7.Click, AddressOf Button7_Click
             AddHandler Button7.Click, AddressOf Button7_Click
 
         ElseIf AppCode = 61 Then
@@ -371,12 +385,14 @@ Partial Public Class Form1
             SubSQLMonitor()
             Label4.Text = "データを更新しました。"
             Beep()
+            RemoveHandler Button7.Click, AddressOf Button7_Click
             AddHandler Button7.Click, AddressOf Button7_Click
         ElseIf AppCode = 62 Then
             Me.ListView1.Items.Clear()
             SubRollbackMonitor()
             Label4.Text = "データを更新しました。"
             Beep()
+            RemoveHandler Button7.Click, AddressOf Button7_Click
             AddHandler Button7.Click, AddressOf Button7_Click
 
         ElseIf AppCode = 63 Then
@@ -386,6 +402,7 @@ Partial Public Class Form1
             CurrentLibCacheMoni()
             Label4.Text = "データを更新しました。"
             Beep()
+            RemoveHandler Button7.Click, AddressOf Button7_Click
             AddHandler Button7.Click, AddressOf Button7_Click
         ElseIf AppCode = 64 Then
             Me.ListView1.Items.Clear()
