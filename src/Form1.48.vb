@@ -147,13 +147,14 @@ Partial Public Class Form1
 
             ' Val reads the leading number, so "2.5" gives 2500 ms. Non-numeric or zero input
             ' gives an Interval below 1, which the setter rejects, and control goes to err with
-            ' Timer2 still off.
+            ' Timer2 restored to its earlier state and interval.
             WorkDbl = Val(sInput)
             WorkDbl = (WorkDbl * 1000)
-            Timer2.Interval = WorkDbl
             If Timer2Flag = 1 Then
                 Timer2.Enabled = True
             End If
+            Timer2.Interval = WorkDbl
+            Timer2Interval = WorkDbl
             Label4.Text = "タイマーは" + sInput + " 秒に変更されました。"
 
         ElseIf AppCode = 81 Then
@@ -232,11 +233,12 @@ Partial Public Class Form1
 
             WorkDbl = Val(sInput)
             WorkDbl = (WorkDbl * 1000)
-            Timer2.Interval = WorkDbl
-
             If Timer2Flag = 1 Then
                 Timer2.Enabled = True
             End If
+
+            Timer2.Interval = WorkDbl
+            Timer2Interval = WorkDbl
 
             Label4.Text = "タイマーは" + sInput + " 秒に変更されました。"
 
@@ -261,10 +263,11 @@ Partial Public Class Form1
 
             WorkDbl = Val(sInput)
             WorkDbl = (WorkDbl * 1000)
-            Timer2.Interval = WorkDbl
             If Timer2Flag = 1 Then
                 Timer2.Enabled = True
             End If
+            Timer2.Interval = WorkDbl
+            Timer2Interval = WorkDbl
             Label4.Text = "タイマーは" + sInput + " 秒に変更されました。"
 
             ' Unlike 80 and 88, the rollback view is redrawn only after a new interval is
@@ -292,10 +295,11 @@ Partial Public Class Form1
 
             WorkDbl = Val(sInput)
             WorkDbl = (WorkDbl * 1000)
-            Timer2.Interval = WorkDbl
             If Timer2Flag = 1 Then
                 Timer2.Enabled = True
             End If
+            Timer2.Interval = WorkDbl
+            Timer2Interval = WorkDbl
             Label4.Text = "タイマーは" + sInput + " 秒に変更されました。"
 
             SubCursorCG()
@@ -321,10 +325,11 @@ Partial Public Class Form1
 
             WorkDbl = Val(sInput)
             WorkDbl = (WorkDbl * 1000)
-            Timer2.Interval = WorkDbl
             If Timer2Flag = 1 Then
                 Timer2.Enabled = True
             End If
+            Timer2.Interval = WorkDbl
+            Timer2Interval = WorkDbl
             Label4.Text = "タイマーは" + sInput + " 秒に変更されました。"
 
             subPGACG()
@@ -361,11 +366,12 @@ Partial Public Class Form1
 
             WorkDbl = (WorkDbl * 1000)
 
-            Timer2.Interval = WorkDbl
-
             If Timer2Flag = 1 Then
                 Timer2.Enabled = True
             End If
+
+            Timer2.Interval = WorkDbl
+            Timer2Interval = WorkDbl
 
             Label4.Text = "タイマーは" + sInput + " 秒に変更されました。"
 
@@ -703,26 +709,29 @@ err: MsgBox(Err.Number & ":" & Err.Description)
 
                 MsgBox("処理はユーザによって中断されました。", 0 + 0, "情報")
 
-                ' On cancel Timer1 is re-enabled whatever Timer1Flag says, so a paused timer
-                ' starts again.
-                Timer1.Enabled = True
+                ' On cancel Timer1 is re-enabled only when Timer1Flag says it was running, so a
+                ' paused timer stays paused.
+                If Timer1Flag = 1 Then
+                    Timer1.Enabled = True
+                End If
 
                 Exit Sub
 
             End If
 
-            ' Val returns a Double that is converted to Integer here. Entries above about 2147483
-            ' seconds overflow and go to err with Timer1 still off.
-            WorkLng = (Val(sInput) * 1000)
-
-            Timer1.Interval = WorkLng
-
             If Timer1Flag = 1 Then
                 Timer1.Enabled = True
             End If
 
-            ' For 60 to 65 Timer1 always runs after a new interval, even when Timer1Flag is 0.
+            ' Val returns a Double that is converted to Integer here. Entries above about 2147483
+            ' seconds overflow and go to err with Timer1 as it was.
+            WorkLng = (Val(sInput) * 1000)
+
+            Timer1.Interval = WorkLng
+
+            ' For 60 to 65 Timer1 always runs after a new interval, and Timer1Flag records that.
             Timer1.Enabled = True
+            Timer1Flag = 1
             Label4.Text = "タイマーは" + sInput + " 秒に変更されました。"
 
             ' Timer1Interval keeps the interval in seconds. Example: 2.5 entered gives 2500 ms and
@@ -745,21 +754,24 @@ err: MsgBox(Err.Number & ":" & Err.Description)
 
                 MsgBox("処理はユーザによって中断されました。", 0 + 0, "情報")
 
-                Timer1.Enabled = True
+                If Timer1Flag = 1 Then
+                    Timer1.Enabled = True
+                End If
 
                 Exit Sub
 
+            End If
+
+            If Timer1Flag = 1 Then
+                Timer1.Enabled = True
             End If
 
             WorkLng = (Val(sInput) * 1000)
 
             Timer1.Interval = WorkLng
 
-            If Timer1Flag = 1 Then
-                Timer1.Enabled = True
-            End If
-
             Timer1.Enabled = True
+            Timer1Flag = 1
 
             Label4.Text = "タイマーは" + sInput + " 秒に変更されました。"
 
@@ -781,21 +793,23 @@ err: MsgBox(Err.Number & ":" & Err.Description)
 
                 MsgBox("処理はユーザによって中断されました。", 0 + 0, "情報")
 
-                Timer1.Enabled = True
+                If Timer1Flag = 1 Then
+                    Timer1.Enabled = True
+                End If
 
                 Exit Sub
 
             End If
-
-            WorkLng = (Val(sInput) * 1000)
-
-            Timer1.Interval = WorkLng
 
             ' Unlike 60 to 65, this branch leaves Timer1 off when Timer1Flag is 0, and it does not
             ' update Timer1Interval.
             If Timer1Flag = 1 Then
                 Timer1.Enabled = True
             End If
+
+            WorkLng = (Val(sInput) * 1000)
+
+            Timer1.Interval = WorkLng
 
             Label4.Text = "タイマーは" + sInput + " 秒に変更されました。"
 
@@ -926,24 +940,26 @@ err: MsgBox(Err.Number & ":" & Err.Description)
                 MsgBox("処理はユーザによって中断されました。", 0 + 0, "情報")
 
                 ' Cancel still redraws the cache lines, names and hit graph, and it turns Timer2
-                ' on whatever Timer2Flag says.
+                ' back on only when Timer2Flag says it was running.
                 CacheLine()
                 CacheNameDisp()
                 SubCurrentHitCG()
 
-                Timer2.Enabled = True
+                If Timer2Flag = 1 Then
+                    Timer2.Enabled = True
+                End If
 
                 Exit Sub
 
             End If
 
-            WorkLng = (Val(sInput) * 1000)
-
-            Timer2.Interval = WorkLng
-
             If Timer2Flag = 1 Then
                 Timer2.Enabled = True
             End If
+
+            WorkLng = (Val(sInput) * 1000)
+
+            Timer2.Interval = WorkLng
 
             ' Timer2Interval keeps seconds here. Example: 3 entered gives Interval 3000 and
             ' Timer2Interval 3.
@@ -970,21 +986,23 @@ err: MsgBox(Err.Number & ":" & Err.Description)
 
                 MsgBox("処理はユーザによって中断されました。", 0 + 0, "情報")
 
-                ' Cancel turns Timer2 on whatever Timer2Flag says, and the file I/O view is not
-                ' redrawn.
-                Timer2.Enabled = True
+                ' Cancel turns Timer2 back on only when Timer2Flag says it was running, and the
+                ' file I/O view is not redrawn.
+                If Timer2Flag = 1 Then
+                    Timer2.Enabled = True
+                End If
 
                 Exit Sub
 
             End If
 
-            WorkLng = (Val(sInput) * 1000)
-
-            Timer2.Interval = WorkLng
-
             If Timer2Flag = 1 Then
                 Timer2.Enabled = True
             End If
+
+            WorkLng = (Val(sInput) * 1000)
+
+            Timer2.Interval = WorkLng
 
             Timer2Interval = WorkLng / 1000
             Label4.Text = "タイマーは" + sInput + " 秒に変更されました。"
