@@ -772,11 +772,12 @@ ErrorHandler:
         kake = Now
         tTime = Format(kake, "yyyy年M月d日 H:mm:ss tt")
         ' Fills the stamp area first so a new time does not overlap the previous one.
-        gra.FillRectangle(br2, 1080, 2, 150, 12)
+        gra.FillRectangle(br2, 1050, 2, 180, 12)
         gra.DrawString(tTime, myFont, br1, 1050, 2)
         myFont.Dispose()
         br1.Dispose()
         br2.Dispose()
+        gra.Dispose()
     End Sub
 
     Private Sub Label4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label4.Click
