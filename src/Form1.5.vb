@@ -22,6 +22,9 @@ Partial Public Class Form1
 
         Dim hatchBrush As New System.Drawing.Drawing2D.HatchBrush( _
         System.Drawing.Drawing2D.HatchStyle.Cross, Drawing.Color.Black, Drawing.Color.Black)
+        Dim titleFont As New Font("MS 明朝", 16)
+        Dim titlePen As New System.Drawing.Pen(System.Drawing.Color.Black, 3)
+        Dim linePen As New System.Drawing.Pen(System.Drawing.Color.Black, 1)
 
         ' 1ページの最大列数
         Dim total_line As Integer
@@ -51,15 +54,15 @@ Partial Public Class Form1
         ' 1ページ最大列数
         total_line = 36
 
-        e.Graphics.DrawString(PrintTitle, New Font("MS 明朝", 16), System.Drawing.Brushes.Black, 160, MarginTop, New StringFormat)
-        e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 3), 160, MarginTop + 24, 300, MarginTop + 24)
+        e.Graphics.DrawString(PrintTitle, titleFont, System.Drawing.Brushes.Black, 160, MarginTop, New StringFormat)
+        e.Graphics.DrawLine(titlePen, 160, MarginTop + 24, 300, MarginTop + 24)
         e.Graphics.DrawString(PrintSubTitle, font3, System.Drawing.Brushes.Black, 330, MarginTop + 6, New StringFormat)
         e.Graphics.DrawString(asub.HeiseiHizuke, font1, System.Drawing.Brushes.Black, ix + 760, MarginTop + 24, New StringFormat)
 
         ' ヘッダー作成
         e.Graphics.FillRectangle(System.Drawing.Brushes.Gainsboro, ix - 3, iy - 1, 873, 16)
 
-        e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 1), ix - 3, iy - 1, ix + 870, iy - 1)
+        e.Graphics.DrawLine(linePen, ix - 3, iy - 1, ix + 870, iy - 1)
 
         e.Graphics.DrawString(PrintHeader(0), font2, System.Drawing.Brushes.Black, ix, iy, New StringFormat)
         e.Graphics.DrawString(PrintHeader(1), font2, System.Drawing.Brushes.Black, ix + 30, iy, New StringFormat)
@@ -71,7 +74,7 @@ Partial Public Class Form1
         e.Graphics.DrawString(PrintHeader(7), font2, System.Drawing.Brushes.Black, ix + 650, iy, New StringFormat)
         e.Graphics.DrawString(PrintHeader(8), font2, System.Drawing.Brushes.Black, ix + 730, iy, New StringFormat)
 
-        e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 1), ix - 3, iy + iwareki, ix + 870, iy + iwareki)
+        e.Graphics.DrawLine(linePen, ix - 3, iy + iwareki, ix + 870, iy + iwareki)
 
         ' Prints at most 36 rows per page. For PrintLineCount = 80, page 1 prints rows 0–35 and
         ' page 2 prints rows 36–71. Page 3 prints rows 72–79 and leaves the loop at i = 8.
@@ -103,7 +106,7 @@ Partial Public Class Form1
             e.Graphics.DrawString(PrintA6(iRow), font2, System.Drawing.Brushes.Black, ix + 550, iy2, New StringFormat)
             e.Graphics.DrawString(PrintA7(iRow), font2, System.Drawing.Brushes.Black, ix + 650, iy2, New StringFormat)
             e.Graphics.DrawString(PrintA8(iRow), font2, System.Drawing.Brushes.Black, ix + 730, iy2, New StringFormat)
-            e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 1), ix - 3, iy + iwareki, ix + 870, iy + iwareki)
+            e.Graphics.DrawLine(linePen, ix - 3, iy + iwareki, ix + 870, iy + iwareki)
 
             i = i + 1
             iRow = iRow + 1
@@ -134,6 +137,10 @@ Partial Public Class Form1
             ' default of False and printing stops here.
             If iLineCount <> PrintLineCount - 1 Then
                 e.HasMorePages = True
+            Else
+                ipage = 0
+                iRow = 0
+                iLineCount = 0
             End If
         Else
 
@@ -152,17 +159,22 @@ Partial Public Class Form1
             ipage = ipage + 1 ' ページをここで加算
 
             ' ページ数
+            iy2 = MarginTop + (37) * iwareki + 65 + 4 * iwareki
             e.Graphics.DrawString("ページ : " & CStr(ipage), font1, System.Drawing.Brushes.Black, ix + 400, iy2)
             ' Resetting the page and line counters makes the next print job start again at page 1.
             e.HasMorePages = False
             ipage = 0
             iLineCount = 0
 
-            font1.Dispose()
-            font2.Dispose()
-            font3.Dispose()
-
         End If
+
+        font1.Dispose()
+        font2.Dispose()
+        font3.Dispose()
+        hatchBrush.Dispose()
+        titleFont.Dispose()
+        titlePen.Dispose()
+        linePen.Dispose()
 
         Exit Sub
 E0:
@@ -205,6 +217,9 @@ E0:
         Dim font3 As New Font("Times New Roman", 10)
 
         Dim pen1 As New Pen(System.Drawing.Color.Black, 1)
+        Dim titleFont As New Font("MS 明朝", 16)
+        Dim titlePen As New Pen(System.Drawing.Color.Black, 3)
+        Dim linePen As New Pen(System.Drawing.Color.Black, 1)
         Dim itbl(12) As Integer
 
         'パターンを点線にする
@@ -254,16 +269,16 @@ E0:
         ' 1ページの最大行数
         total_line = 36
 
-        e.Graphics.DrawString(PrintTitle, New Font("MS 明朝", 16), System.Drawing.Brushes.Black, 120, MarginTop, New StringFormat)
-        e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 3), 120, MarginTop + 25, 300, MarginTop + 25)
+        e.Graphics.DrawString(PrintTitle, titleFont, System.Drawing.Brushes.Black, 120, MarginTop, New StringFormat)
+        e.Graphics.DrawLine(titlePen, 120, MarginTop + 25, 300, MarginTop + 25)
         e.Graphics.DrawString(PrintSubTitle, font3, System.Drawing.Brushes.Black, 430, MarginTop + 6, New StringFormat)
         e.Graphics.DrawString(asub.HeiseiHizuke, font1, System.Drawing.Brushes.Black, ix + 800, MarginTop + 24, New StringFormat)
 
         ' ヘッダー作成
         e.Graphics.FillRectangle(System.Drawing.Brushes.Gainsboro, ix - 3, iy - 1, 973, 16)
 
-        e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 1), ix - 3, iy - 1, ix + 970, iy - 1)
-        e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 1), ix - 3, iy + 15, ix + 970, iy + 15)
+        e.Graphics.DrawLine(linePen, ix - 3, iy - 1, ix + 970, iy - 1)
+        e.Graphics.DrawLine(linePen, ix - 3, iy + 15, ix + 970, iy + 15)
 
         Dim iCol As Integer = 0
 
@@ -311,7 +326,7 @@ E0:
             ' row, so rows are grouped in pairs. Because iRow keeps counting across pages and 36
             ' is even, the pairing is the same on every page.
             If ix2 = 1 Then
-                e.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 1), ix - 3, iy + iWareki, ix + 970, iy + iWareki)
+                e.Graphics.DrawLine(linePen, ix - 3, iy + iWareki, ix + 970, iy + iWareki)
             Else
                 e.Graphics.DrawLine(pen1, ix - 3, iy + iWareki, ix + 970, iy + iWareki)
             End If
@@ -347,6 +362,10 @@ E0:
             ' this is the final page.
             If iLineCount <> PrintLineCount - 1 Then
                 e.HasMorePages = True
+            Else
+                ipage = 0
+                iRow = 0
+                iLineCount = 0
             End If
         Else
 
@@ -372,11 +391,15 @@ E0:
             ipage = 0
             iLineCount = 0
 
-            font1.Dispose()
-            font2.Dispose()
-            font3.Dispose()
-
         End If
+
+        font1.Dispose()
+        font2.Dispose()
+        font3.Dispose()
+        pen1.Dispose()
+        titleFont.Dispose()
+        titlePen.Dispose()
+        linePen.Dispose()
 
         Exit Sub
 E0:
