@@ -58,6 +58,7 @@ Partial Public Class Form1
                 IpStr3 = ListView3.SelectedItems(I).SubItems(Code1).Text
                 IpStr2 = ListView3.SelectedItems(I).SubItems(2).Text
                 IpStr1 = ListView3.SelectedItems(I).SubItems(SecletedNo1).Text
+                S = AppCodeA
                 ' Rows whose program column is this tool's own executable pass S = -1.
                 If IpStr2 = "ORADOTNET.exe" Then
                     S = -1
@@ -176,10 +177,10 @@ ListView3_SelectedIndexChanged_Err:
 
         Gra1 = Panel1.CreateGraphics
 
-        fontObj1 = New Font("Time New Roman", 70)
-        fontObj2 = New Font("Time New Roman", 20)
-        fontObj3 = New Font("Time New Roman", 24)
-        fontObj4 = New Font("Time New Roman", 10)
+        fontObj1 = New Font("Times New Roman", 70)
+        fontObj2 = New Font("Times New Roman", 20)
+        fontObj3 = New Font("Times New Roman", 24)
+        fontObj4 = New Font("Times New Roman", 10)
         Obj1 = New SolidBrush(Color.SlateBlue)
         Obj2 = New SolidBrush(Color.LimeGreen)
         Obj3 = New SolidBrush(Color.DarkOrange)
@@ -206,11 +207,13 @@ ListView3_SelectedIndexChanged_Err:
         Obj3.Dispose()
         Obj4.Dispose()
         Obj5.Dispose()
+        Gra1.Dispose()
         Exit Sub
 
 StartGamen_Err:
 
         MsgBox(CStr(Err.Number) & ":" & Err.Description)
+        DisposeAll(fontObj1, fontObj2, fontObj3, fontObj4, Obj1, Obj2, Obj3, Obj4, Obj5, Gra1)
     End Sub
 
     ''' <summary>
