@@ -165,7 +165,9 @@ Partial Public Class Form1
                 If Module1.printA0(pagecount + 1) = " --" Then
                     e.Graphics.DrawLine(pen, ix - 3, intY + bb, ix + 990, intY + bb)
                 Else
-                    e.Graphics.DrawLine(New System.Drawing.Pen(Drawing.Color.Black, 1), ix - 3, intY + bb, ix + 990, intY + bb)
+                    Using solidPen As New System.Drawing.Pen(Drawing.Color.Black, 1)
+                        e.Graphics.DrawLine(solidPen, ix - 3, intY + bb, ix + 990, intY + bb)
+                    End Using
                 End If
 
                 hh += 1
@@ -256,19 +258,19 @@ Partial Public Class Form1
                 initValue = 0   'IX、EXは0～
                 slideNo = 0     '行は１～35、36（初回が１となっている）
 
-                ' 変数の削除
-                fontPrintText.Dispose()
-                fontHead.Dispose()
-                fontTitle.Dispose()
-                fontMsg.Dispose()
-                pen.Dispose()
             End If
 
+            ' 変数の削除
+            Call DisposePrintObjects(fontPrintText, fontHead, fontTitle, fontMsg, pen)
             Exit Sub
-' Any runtime error shows its number and description and returns; the static counters keep their
-' current values.
+' Any runtime error shows its number and description, releases the page objects and resets the
+' static counters so the next print job starts from the first row.
 ErrHand:
         MsgBox(Err.Number & ":" & Err.Description)
+        Call DisposePrintObjects(fontPrintText, fontHead, fontTitle, fontMsg, pen)
+        initValue = 0
+        slideNo = 0
+        pagecount = 0
 
     End Sub
     ''' <summary>
@@ -447,17 +449,17 @@ ErrHand:
                 initValue = 0   'IX、EXは0～
                 slideNo = 0     '行は１～35、36（初回が１となっている）
                 pagecount = 0
-
-                ' 変数の削除
-                fontPrintText.Dispose()
-                fontHead.Dispose()
-                fontTitle.Dispose()
-                fontMsg.Dispose()
             End If
 
+            ' 変数の削除
+            Call DisposePrintObjects(fontPrintText, fontHead, fontTitle, fontMsg)
             Exit Sub
 ErrHand:
         MsgBox(Err.Number & ":" & Err.Description)
+        Call DisposePrintObjects(fontPrintText, fontHead, fontTitle, fontMsg)
+        initValue = 0
+        slideNo = 0
+        pagecount = 0
 
     End Sub
     Public Sub AppCode18Print(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
@@ -657,6 +659,12 @@ ErrHand:
         Next i
 
 
+    End Sub
+
+    Private Sub DisposePrintObjects(ByVal ParamArray items() As IDisposable)
+        For Each item As IDisposable In items
+            If item IsNot Nothing Then item.Dispose()
+        Next
     End Sub
 
 
