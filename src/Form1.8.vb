@@ -139,7 +139,9 @@ Partial Public Class Form1
 			'ｐ列
 			e.Graphics.DrawString(PrintA12(IntPage), PhFont09, Brushes.Black, intLL + 930, intCC, New StringFormat)
 			' The rule sits 15 below the row top, so it also forms the top line of the next row.
-			e.Graphics.DrawLine(New Pen(Color.Black, 1), intLL - 3, intBB + intMM, intLL + 1000, intBB + intMM)
+			Dim rowPen As New Pen(Color.Black, 1)
+			e.Graphics.DrawLine(rowPen, intLL - 3, intBB + intMM, intLL + 1000, intBB + intMM)
+			rowPen.Dispose()
 
 			intI += 1
 			IntPage += 1
@@ -183,7 +185,7 @@ Partial Public Class Form1
 			DocGraDrvTitle(intAA, intBB, e)
 
 			intP += 1
-			e.Graphics.DrawString("ページ : " & intP, PhFont07, Brushes.Black, intLL + 400, intBB)
+			e.Graphics.DrawString("ページ : " & intP, PhFont07, Brushes.Black, intLL + 400, MarginTop + 37 * intMM + 65 + 4 * intMM)
 
 			e.HasMorePages = False
             intP = 0
@@ -199,11 +201,13 @@ Partial Public Class Form1
             PhFont16.Dispose()
             PhFont16 = Nothing
         End If
+		DisposeFonts(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
 		Exit Sub
 ' Any runtime error jumps here and is shown as number and description, and the Static counters
 ' keep their values.
 Err_Renamed:
 		MsgBox(Err.Number & ":" & Err.Description)
+		DisposeFonts(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
 
 	End Sub
 	''' <summary>
@@ -212,21 +216,28 @@ Err_Renamed:
 	''' header band and row rules.
 	''' </summary>
 	Sub AppCode19Sub(ByVal ix As Integer, ByVal iy1 As Integer, ByVal iy2 As Integer, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix - 3, iy1, ix - 3, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 28, iy1, ix + 28, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 188, iy1, ix + 188, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 298, iy1, ix + 298, iy2)
+		Dim sepPen As New Pen(Color.Black, 1)
+		e.Graphics.DrawLine(sepPen, ix - 3, iy1, ix - 3, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 28, iy1, ix + 28, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 188, iy1, ix + 188, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 298, iy1, ix + 298, iy2)
 
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 353, iy1, ix + 353, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 408, iy1, ix + 408, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 498, iy1, ix + 498, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 578, iy1, ix + 578, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 658, iy1, ix + 658, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 738, iy1, ix + 738, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 788, iy1, ix + 788, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 858, iy1, ix + 858, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 930, iy1, ix + 930, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 1000, iy1, ix + 1000, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 353, iy1, ix + 353, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 408, iy1, ix + 408, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 498, iy1, ix + 498, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 578, iy1, ix + 578, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 658, iy1, ix + 658, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 738, iy1, ix + 738, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 788, iy1, ix + 788, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 858, iy1, ix + 858, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 928, iy1, ix + 928, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 1000, iy1, ix + 1000, iy2)
+		sepPen.Dispose()
+	End Sub
+	Private Sub DisposeFonts(ByVal ParamArray fonts() As Font)
+		For Each f As Font In fonts
+			If f IsNot Nothing Then f.Dispose()
+		Next
 	End Sub
 	''' <summary>
 	''' Uses the same paging as AppCode19PrintA with a 9-column layout 910 units wide. Its Static
@@ -322,7 +333,9 @@ Err_Renamed:
 			'ｌ列
 			e.Graphics.DrawString(PrintA8(IntPage), PhFont09, Brushes.Black, intLL + 840, intCC, New StringFormat)
 
-			e.Graphics.DrawLine(New Pen(Color.Black, 1), intLL - 3, intBB + intMM, intLL + 910, intBB + intMM)
+			Dim rowPen As New Pen(Color.Black, 1)
+			e.Graphics.DrawLine(rowPen, intLL - 3, intBB + intMM, intLL + 910, intBB + intMM)
+			rowPen.Dispose()
 
 			intI += 1
 			IntPage += 1
@@ -358,7 +371,7 @@ Err_Renamed:
 			DocGraDrvTitle(intAA, intBB, e)
 
 			intP += 1
-			e.Graphics.DrawString("ページ : " & intP, PhFont07, Brushes.Black, intLL + 400, intBB)
+			e.Graphics.DrawString("ページ : " & intP, PhFont07, Brushes.Black, intLL + 400, MarginTop + 37 * intMM + 65 + 4 * intMM)
 			e.HasMorePages = False
 			intP = 0
 			intPRINT = 0
@@ -373,9 +386,11 @@ Err_Renamed:
 			PhFont16.Dispose()
 			PhFont16 = Nothing
 		End If
+		DisposeFonts(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
 		Exit Sub
 Err_Renamed:
 		MsgBox(Err.Number & ":" & Err.Description)
+		DisposeFonts(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
 
 	End Sub
 	''' <summary>
@@ -383,18 +398,20 @@ Err_Renamed:
 	''' outer edges at ix-3 and ix+910 match the header band and row rules.
 	''' </summary>
 	Sub AppCode19SubB(ByVal ix As Integer, ByVal iy1 As Integer, ByVal iy2 As Integer, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix - 3, iy1, ix - 3, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 28, iy1, ix + 28, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 228, iy1, ix + 228, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 308, iy1, ix + 308, iy2)
+		Dim sepPen As New Pen(Color.Black, 1)
+		e.Graphics.DrawLine(sepPen, ix - 3, iy1, ix - 3, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 28, iy1, ix + 28, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 228, iy1, ix + 228, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 308, iy1, ix + 308, iy2)
 
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 488, iy1, ix + 488, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 578, iy1, ix + 578, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 668, iy1, ix + 668, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 758, iy1, ix + 758, iy2)
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 838, iy1, ix + 838, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 488, iy1, ix + 488, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 578, iy1, ix + 578, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 668, iy1, ix + 668, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 758, iy1, ix + 758, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 838, iy1, ix + 838, iy2)
 
-		e.Graphics.DrawLine(New Pen(Color.Black, 1), ix + 910, iy1, ix + 910, iy2)
+		e.Graphics.DrawLine(sepPen, ix + 910, iy1, ix + 910, iy2)
+		sepPen.Dispose()
 	End Sub
 
 End Class
