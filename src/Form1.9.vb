@@ -28,8 +28,8 @@ Partial Public Class Form1
         i = 0
 
         ' Static locals keep their values between calls on this form. PrintCount indexes the
-        ' PrintA arrays and carries over from page to page. It returns to 0 only when the loop
-        ' reaches PrintLineCount.
+        ' PrintA arrays. Each job is one page, so both counters go back to 0 before a normal
+        ' return.
         Static PrintCount As Integer = 0
         Static PrintCount2 As Integer = 0
 
@@ -156,9 +156,9 @@ Partial Public Class Form1
         '頁
         PagePrintOut(e, pleft + 400, py, PrintCount2)
 
-        ' After a completed call the next one starts with PrintCount2 = 0, so the page number
-        ' passed above is 1.
+        ' One page per job (HasMorePages is never set): the next job starts at row 0, page 1.
         PrintCount2 = 0
+        PrintCount = 0
         px = 0
 
         font.Dispose()
@@ -170,6 +170,9 @@ Partial Public Class Form1
 ' skipped, so the static counters keep the values they had at that point.
 err_:
         MsgBox(Err.Number & ":" & Err.Description)
+        If font IsNot Nothing Then font.Dispose()
+        If font10 IsNot Nothing Then font10.Dispose()
+        If font11 IsNot Nothing Then font11.Dispose()
 
     End Sub
 
@@ -302,6 +305,7 @@ err_:
 
 
         PrintCount2 = 0
+        PrintCount = 0
         px = 0
 
         font.Dispose()
@@ -311,6 +315,9 @@ err_:
         Exit Sub
 err_:
         MsgBox(Err.Number & ":" & Err.Description)
+        If font IsNot Nothing Then font.Dispose()
+        If font10 IsNot Nothing Then font10.Dispose()
+        If font11 IsNot Nothing Then font11.Dispose()
 
     End Sub
 
@@ -452,6 +459,7 @@ err_:
 
 
         PrintCount2 = 0
+        PrintCount = 0
         px = 0
 
         font.Dispose()
@@ -461,6 +469,9 @@ err_:
         Exit Sub
 err_:
         MsgBox(Err.Number & ":" & Err.Description)
+        If font IsNot Nothing Then font.Dispose()
+        If font10 IsNot Nothing Then font10.Dispose()
+        If font11 IsNot Nothing Then font11.Dispose()
 
     End Sub
 
