@@ -192,7 +192,7 @@ Public Class Form3
         End If
 
         If AppCode = 8 Then
-            SetWin("表領域情報解説", 5)
+            SetWin("表領域情報解説", 13)
             TB1.Text = vbCrLf & _
                 "　表領域の基本的な情報を表示するためのメニューです。各項目の説明は以下の通りです。" & vbCrLf & _
                 vbCrLf & _
