@@ -115,6 +115,7 @@ L_error:
         Dim ii, ix As Integer
         ii = 0
         ix = 0
+        Try
         oleCmd = New OleDb.OleDbCommand(SQL(107), oleCn)
         oleReader = oleCmd.ExecuteReader
         ii = 1
@@ -146,6 +147,13 @@ L_error:
         ReadSGAStat2 = ix
         oleReader.Close()
         oleCmd.Dispose()
+        Finally
+            If ii = 1 Then
+                oleReader.Close()
+                oleCmd.Dispose()
+                ii = 0
+            End If
+        End Try
     End Function
 
     Public Function UnixOrWindows(ByRef OsCode As Integer) As String
@@ -693,6 +701,7 @@ L_error:
             Next kk
         Next jj
         jj = 0
+        Try
         oleCmd = New OleDb.OleDbCommand(SQL(104), oleCn)
         oleReader = oleCmd.ExecuteReader
         ii = 1
@@ -741,6 +750,13 @@ L_error:
         oleCmd.Dispose()
         ii = 0
         NoOfUCount = jj
+        Finally
+            If ii = 1 Then
+                oleReader.Close()
+                oleCmd.Dispose()
+                ii = 0
+            End If
+        End Try
     End Function
 
     Public Function GetCountSelectUserID(ByVal UserID As String) As Integer
@@ -748,8 +764,9 @@ L_error:
         Dim Cl As New Cl1
         Dim ix, ii As Integer
         ii = 0
-        ' Val turns SqlTraceUserID into a number before appending, so non-numeric text becomes 0.
-        SqlText = SQL(106) & Val(SqlTraceUserID)
+        ' Val turns UserID into a number before appending, so non-numeric text becomes 0.
+        SqlText = SQL(106) & Val(UserID)
+        Try
         oleCmd = New OleDb.OleDbCommand(SqlText, oleCn)
         oleReader = oleCmd.ExecuteReader
         ii = 1
@@ -758,6 +775,13 @@ L_error:
         oleReader.Close()
         oleCmd.Dispose()
         ii = 0
+        Finally
+            If ii = 1 Then
+                oleReader.Close()
+                oleCmd.Dispose()
+                ii = 0
+            End If
+        End Try
     End Function
 
     Public Function FileIoRead() As Integer
