@@ -96,14 +96,14 @@ Partial Public Class Form1
             no = Gra_Blocks(i)
             loop_cou = Gra_Seg_Type(i)
             For j = 0 To no - 1
-                ' The counter advances only when a block falls inside the page, so a run whose
-                ' first block lies outside the page draws nothing here.
+                ' The counter advances with every block, so only the part of a run that lies
+                ' inside the page is drawn.
                 If s_block_id <= orevoc And orevoc <= e_block_id Then
                     ' This is the page-relative cell index, 0 to 12799 for a block on this page.
                     block_no = orevoc - page_objno * 12800
                     G_Rect_UseTabExp(block_no, TbGraphFlag, 13)
-                    orevoc = orevoc + 1
                 End If
+                orevoc = orevoc + 1
             Next j
         Next i
 
@@ -129,8 +129,8 @@ Partial Public Class Form1
                 If s_block_id <= orevoc And orevoc <= e_block_id Then
                     block_no = orevoc - page_objno * 12800
                     G_Rect_UseTab(block_no, TbGraphFlag, obj_color)
-                    orevoc = orevoc + 1
                 End If
+                orevoc = orevoc + 1
             Next j
         Next i
 
@@ -158,8 +158,8 @@ Partial Public Class Form1
                         block_no = orevoc - page_objno * 12800
                         G_Rect_UseTabExp(block_no, TbGraphFlag, 13)
                         G_Rect_BlockTb(block_no, segtype)
-                        orevoc = orevoc + 1
                     End If
+                    orevoc = orevoc + 1
                 Next j
             Next i
 
@@ -181,8 +181,8 @@ Partial Public Class Form1
                         block_no = orevoc - page_objno * 12800
                         G_Rect_UseTab(block_no, TbGraphFlag, obj_color)
                         G_Rect_BlockTb(block_no, segtype)
-                        orevoc = orevoc + 1
                     End If
+                    orevoc = orevoc + 1
                 Next j
             Next i
 
