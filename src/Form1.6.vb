@@ -146,8 +146,14 @@ Partial Public Class Form1
                 ' The page number sits at MarginTop + 680, 60 below the footer block.
                 iy5 = MarginTop + 37 * iDataMax + 65 + 4 * iDataMax
                 e.Graphics.DrawString("ページ : " & PrintAppCnt_AppCode13, PrintFont8, Brushes.Black, ix + 450, iy5)
-                ' Another page is requested unless this full page held the final row.
+                ' Another page is requested. When this full page held the final row, the next
+                ' call prints the second list.
                 If PrintCount1 <> PrintLineCount - 1 Then
+                    e.HasMorePages = True
+                Else
+                    SW = 1
+                    PrintCount1 = 0
+                    ClassNO1 = 0
                     e.HasMorePages = True
                 End If
             Else
@@ -243,6 +249,13 @@ Partial Public Class Form1
                       Brushes.Black, ix + 450, iy5)
                 If PrintCount2 <> PrintLineCount - 1 Then
                     e.HasMorePages = True
+                Else
+                    ' This full page held the final row: the next run starts again at page one.
+                    SW = 0
+                    ClassNO1 = 0
+                    PrintAppCnt_AppCode13 = 0
+                    PrintAppCnt_AppCode70 = 0
+                    PrintCount2 = 0
                 End If
             Else
 
