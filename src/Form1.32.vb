@@ -191,6 +191,7 @@ Partial Public Class Form1
         Font0.Dispose()
         font11.Dispose()
         MyBrush.Dispose()
+        g2.Dispose()
 
     End Sub
 
@@ -679,6 +680,7 @@ Label1:
         solidBrush3.Dispose()
         solidBrush4.Dispose()
         solidBrush5.Dispose()
+        g2.Dispose()
 
         Button8.Text = "ﾃﾞｰﾀ更新"
         Button9.Text = "ﾀｲﾏｰ設定"
