@@ -126,7 +126,7 @@ Partial Public Class Form1
             ' index must be the name's position in TsNameStr.
             TsNo = cls1.GetTableSpaceNo(RecCountTS, TsNameStr, TsName2)
             ' Converts bytes to MB, e.g. 5242880 becomes 5.0.
-            TsPrice(TsNo) = TsPrice2 / 1024 / 1024
+            If TsNo <> -1 Then TsPrice(TsNo) = TsPrice2 / 1024 / 1024
 
         End While
 
