@@ -75,6 +75,8 @@ Public Class PrintTests
             Dim doc = app.Main.PrintDocument1
             Dim previews As New List(Of Boolean)
             AddHandler doc.PrintPage, Sub(s, e) previews.Add(doc.PrintController.IsPreview)
+            ' The preview draws its pages when it is first painted; paint it before the box is closed.
+            AddHandler app.Main.PrintPreviewDialog1.Shown, Sub(s, e) app.Main.PrintPreviewDialog1.PrintPreviewControl.Refresh()
             Using boxes As New Dialogs()
                 app.Main.Button8.PerformClick()
             End Using
