@@ -101,6 +101,28 @@ Public Class GraphTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Page 2 of the maps (blocks 12800 on): SYSTEM's SOURCE$ extent runs from block 11913 over
+    ''' the edge of page 1 to 12936, so the page's first cell is in use.
+    ''' </summary>
+    <Theory>
+    <InlineData("表領域状況", 33, 28, "Aquamarine")>
+    <InlineData("表配置ｸﾞﾗﾌ", 194, 28, "CadetBlue")>
+    <InlineData("索引配置ｸﾞﾗﾌ", 194, 28, "CadetBlue")>
+    Public Sub AnExtentFromThePageBeforeIsDrawnOnTheNextPage(entry As String, x As Integer, y As Integer, colour As String)
+        Using app As New App(), boxes As New Dialogs()
+            app.Open("全体情報\Oracle基本情報")
+            app.Open("グラフィックス\" & entry)
+            app.Main.ComboBox1.Text = "SYSTEM"
+            Press(app.Main.Button4)
+            app.Main.ComboBox2.Text = CStr(app.Main.ComboBox2.Items(1))
+            Press(app.Main.Button5)
+            Assert.Equal("", boxes.Text)
+            Assert.StartsWith("2page", app.Main.Label4.Text)
+            Assert.Equal(Color.FromName(colour).ToArgb(), Pixel(app.Main, x, y).ToArgb())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AClickOnATableNameHighlightsIt()
         Using app As New App(), boxes As New Dialogs()
@@ -279,6 +301,29 @@ Public Class GraphTests
                 Dim f = p.Split(","c)
                 Assert.Equal(f(2) & " " & Color.FromName(f(2)).ToArgb(), f(2) & " " & Pixel(app.Main, CInt(f(0)), CInt(f(1))).ToArgb())
             Next
+            Assert.Equal("", boxes.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ARefusedIntervalKeepsTheSgaGraphRefreshing()
+        Using app As New App(), boxes As New Dialogs("0")
+            app.Open("グラフィックス\ＳＧＡｸﾞﾗﾌ")
+            Press(app.Main.Button5)
+            Press(app.Main.Button11)
+            Press(app.Main.Button9)
+            Assert.True(app.Main.Timer2.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ATableNameTypedWithoutItsSizeDrawsNothing()
+        Using app As New App(), boxes As New Dialogs()
+            app.Open("グラフィックス\表、索引相関図")
+            app.Main.ComboBox1.Text = "SCOTT"
+            Press(app.Main.Button4)
+            app.Main.ComboBox2.Text = "EMP"
+            Press(app.Main.Button5)
             Assert.Equal("", boxes.Text)
         End Using
     End Sub

@@ -61,6 +61,7 @@ Public Class MonitorTests
     <InlineData("ﾛｰﾙﾊﾞｯｸｾｸﾞﾒﾝﾄ", "ListView4", "HR	_SYSSMU7$	3	107	06/13/11 09:53:08")>
     <InlineData("ﾗｲﾌﾞﾗﾘ･ｷｬｯｼｭ", "ListView3", "SQL AREA	48211	43387")>
     <InlineData("ﾌｧｲﾙI/Oﾓﾆﾀｰ", "ListView3", "users01.dbf	USERS	212	96	318	121	61	24")>
+    <InlineData("ﾌｧｲﾙI/Oﾓﾆﾀｰ", "ListView3", "system01.dbf	SYSTEM	")>
     <InlineData("ｷｬｯｼｭ･ﾋｯﾄ率", "ListView3", "dc_users	42	31	102443	31")>
     <InlineData("ﾛｯｸ･ﾓﾆﾀｰ", "ListView3", "SCOTT	145	sqlplus.exe	ＴＸ：行ロック	_SYSSMU3$	ロールバック	---	1234	1873秒")>
     <InlineData("ﾌﾟﾛｾｽ･ﾓﾆﾀｰ", "ListView3", "6302	SYSTEM	oracle	UNKNOWN	oracle@dbsv01	通常ﾌﾟﾛｾｽ	782413	1578049")>
@@ -192,6 +193,24 @@ Public Class MonitorTests
             Assert.Equal(5000, app.Main.Timer1.Interval)
             Assert.True(app.Main.Timer1.Enabled)
             Assert.EndsWith("情報: 処理はユーザによって中断されました。", boxes.Text)
+        End Using
+    End Sub
+
+    ' An interval the timer refuses ("0") leaves it running, and a blank answer while it is stopped
+    ' leaves it stopped.
+    <Theory>
+    <InlineData("ﾛｰﾙﾊﾞｯｸｾｸﾞﾒﾝﾄ")>
+    <InlineData("ﾌｧｲﾙI/Oﾓﾆﾀｰ")>
+    <InlineData("ﾛｯｸ･ﾓﾆﾀｰ")>
+    Public Sub ARefusedOrCancelledTimerChangeLeavesTheTimerAsItWas(entry As String)
+        Using app As New App(), boxes As New Dialogs("0", MsgBoxResult.Ok, "")
+            OpenMonitor(app, entry)
+            app.Main.Button8.PerformClick()
+            app.Main.Button11.PerformClick()
+            Assert.True(app.Main.Timer1.Enabled)
+            app.Main.Button9.PerformClick()
+            app.Main.Button11.PerformClick()
+            Assert.False(app.Main.Timer1.Enabled)
         End Using
     End Sub
 

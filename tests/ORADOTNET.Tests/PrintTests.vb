@@ -105,4 +105,10 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ''' <summary>The date in each page's heading is written in the era of today.</summary>
+    <Fact>
+    Public Sub TheHeadingsDateIsInTodaysEra()
+        Assert.Equal("令和" & (Today.Year - 2018) & "年" & Today.Month & "月" & Today.Day & "日", New Cl1().HeiseiHizuke())
+    End Sub
+
 End Class
