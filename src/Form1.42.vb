@@ -434,14 +434,14 @@ Partial Public Class Form1
         oleReader = oleCmd.ExecuteReader()
         gn = 1
         oleReader.Read()
-        Dim memSort As Double
-        memSort = CDbl(oleReader.GetValue(0))   ' メモリソートの量 (ページ）
         Dim diskSort As Double
-        diskSort = CDbl(oleReader.GetValue(1))   ' ソートがディスクで行われた回数
+        diskSort = CDbl(oleReader.GetValue(0))   ' ソートがディスクで行われた回数
+        Dim memSort As Double
+        memSort = CDbl(oleReader.GetValue(1))   ' メモリソートの量 (ページ）
         Dim memref As Double
-        ' Share of sorts done on disk. Example: 990 memory and 10 disk gives 0.01, which the
-        ' "%" format scales to "1.000 %". Both zero yields NaN, not an exception.
-        memref = diskSort / (memSort + diskSort)
+        ' Share of sorts done in memory. Example: 990 memory and 10 disk gives 0.99, which the
+        ' "%" format scales to "99.000 %". Both zero yields NaN, not an exception.
+        memref = memSort / (diskSort + memSort)
         oleReader.Close()
         oleCmd.Dispose()
         gn = 0
