@@ -200,11 +200,11 @@ ErrorHandler:
         Dim intJoti As Integer
         Dim intNo As Integer
         Dim intLineCount As Integer
-        Dim lngExtents As Long
+        Dim lngNextExtent As Long
         Dim intRowNo As Integer
         Dim intMaxRow As Integer
-        Dim lngNotDefine As Long
-        Dim lngNextExt As Long
+        Dim lngExtents As Long
+        Dim lngOptSize As Long
 
         'DB接続
         If (cRb.LoginCheck = 0) Then Exit Sub
@@ -218,12 +218,12 @@ ErrorHandler:
         If DispSize = 1 Then intMaxLine = 42 Else intMaxLine = 58
 
         intNo = 0
-        Dim intPnc As Integer
-        Dim intPnp As Integer
+        Dim intMinExtents As Integer
+        Dim intMaxExtents As Integer
         Dim intLineHeight As Integer = 133
         Dim strJoti As String
         Dim lngFactor As Long
-        Dim lngNextExtent As Long
+        Dim lngInitialExtent As Long
         Dim intTsStat As Integer
         Dim intStat As Integer
         Dim strStat As String
@@ -232,7 +232,7 @@ ErrorHandler:
         Dim strPnc2 As String
         Dim strPnp As String
         Dim strLine As String
-        Dim strLineCount As String
+        Dim strOptSize As String
 
 
         PrintTitle = "ロールバック領域情報"
@@ -285,7 +285,7 @@ ErrorHandler:
 
         While oleReader.Read
 
-            Dim strRowCount As String = oleReader.GetValue(0)
+            Dim strSegmentName As String = oleReader.GetValue(0)
 
             Dim strPnm1 As String = oleReader.GetValue(1)
 
@@ -294,25 +294,25 @@ ErrorHandler:
             ' Bytes are turned into KB. The Double result rounds half to even on assignment to
             ' Long, so 1536/1024 = 1.5 becomes 2 and 2560/1024 = 2.5 also becomes 2.
             lngFactor = oleReader.GetValue(3) / 1024
-            lngNextExtent = oleReader.GetValue(4) / 1024
-            lngExtents = oleReader.GetValue(5)
+            lngInitialExtent = oleReader.GetValue(4) / 1024
+            lngNextExtent = oleReader.GetValue(5)
 
-            lngNotDefine = oleReader.GetValue(6)
+            lngExtents = oleReader.GetValue(6)
 
 
-            intPnc = oleReader.GetValue(7)
+            intMinExtents = oleReader.GetValue(7)
 
-            intPnp = oleReader.GetValue(8)
-            lngNextExt = oleReader.GetValue(9)
+            intMaxExtents = oleReader.GetValue(8)
+            lngOptSize = oleReader.GetValue(9)
 
             strNo = (intNo + 1).ToString
             strNo = RSet(strNo, 3)
 
             strPnsu = lngFactor.ToString
             strPnsu = RSet(strPnsu, 9)
-            strPnc = intPnc.ToString
+            strPnc = intMinExtents.ToString
             strPnc = RSet(strPnc, 8)
-            strPnp = intPnp.ToString
+            strPnp = intMaxExtents.ToString
             strPnp = RSet(strPnp, 8)
             ' Statuses other than ONLINE and OFFLINE are shown as received.
             If strStat = "ONLINE" Then
@@ -326,33 +326,33 @@ ErrorHandler:
             End If
 
             ' -999 is shown as 未設定 and is never divided, so the sentinel cannot turn into a size.
-            If lngExtents = -999 Then
+            If lngNextExtent = -999 Then
                 strLine = "未設定"
             Else
-                lngExtents = lngExtents / 1024
-                strLine = lngExtents.ToString
+                lngNextExtent = lngNextExtent / 1024
+                strLine = lngNextExtent.ToString
                 strLine = RSet(strLine, 9)
             End If
 
 
-            strJoti = lngNotDefine.ToString
+            strJoti = lngExtents.ToString
 
             strJoti = RSet(strJoti, 6)
-            strPnc2 = intPnc.ToString
+            strPnc2 = intMinExtents.ToString
             strPnc2 = RSet(strPnc2, 6)
-            strPnp = intPnp.ToString
+            strPnp = intMaxExtents.ToString
             strPnp = RSet(strPnp, 6)
             ' Here the sentinel is -1, not -999. Only other values are converted to KB.
-            If lngNextExt = -1 Then
-                strLineCount = "未設定"
+            If lngOptSize = -1 Then
+                strOptSize = "未設定"
             Else
-                lngNextExt = lngNextExt / 1024
-                strLineCount = lngNextExt.ToString
-                strLineCount = RSet(strLineCount, 9)
+                lngOptSize = lngOptSize / 1024
+                strOptSize = lngOptSize.ToString
+                strOptSize = RSet(strOptSize, 9)
             End If
 
             PrintA0(intNo) = strNo
-            PrintA1(intNo) = strRowCount
+            PrintA1(intNo) = strSegmentName
             PrintA2(intNo) = strPnm1
             PrintA3(intNo) = strStat
             PrintA4(intNo) = strPnsu
@@ -361,10 +361,10 @@ ErrorHandler:
             PrintA7(intNo) = strJoti
             PrintA8(intNo) = strPnc2
             PrintA9(intNo) = strPnp
-            PrintA10(intNo) = strLineCount
+            PrintA10(intNo) = strOptSize
 
             ListView3.Items.Add(strNo, intNo)
-            ListView3.Items(intNo).SubItems.Add(strRowCount)
+            ListView3.Items(intNo).SubItems.Add(strSegmentName)
             ListView3.Items(intNo).SubItems.Add(strPnm1)
             ListView3.Items(intNo).SubItems.Add(strStat)
             ListView3.Items(intNo).SubItems.Add(strPnsu)
@@ -373,7 +373,7 @@ ErrorHandler:
             ListView3.Items(intNo).SubItems.Add(strJoti)
             ListView3.Items(intNo).SubItems.Add(strPnc2)
             ListView3.Items(intNo).SubItems.Add(strPnp)
-            ListView3.Items(intNo).SubItems.Add(strLineCount)
+            ListView3.Items(intNo).SubItems.Add(strOptSize)
 
 
             intNo = intNo + 1
