@@ -466,18 +466,7 @@ ErrJp:
             reccnt = 0
         End If
 
-        myFont9.Dispose()
-        myFont10.Dispose()
-        myFont14.Dispose()
-        myFont16.Dispose()
-        myBrush1.Dispose()
-        myBrush2.Dispose()
-        myBrush3.Dispose()
-        Pen1.Dispose()
-        Pen1B.Dispose()
-        Pen2.Dispose()
-        Pen2B.Dispose()
-        If g IsNot Nothing Then g.Dispose()
+        DisposeAll(myFont9, myFont10, myFont14, myFont16, myBrush1, myBrush2, myBrush3, Pen1, Pen1B, Pen2, Pen2B, g)
 
         Exit Sub
     End Sub

@@ -468,23 +468,7 @@ ErrTrap:
         ' Any runtime error ends here with its number and description. The pens, fonts, brushes
         ' and graphics object are released; SectionButton3_1 and the completion text are skipped.
         MsgBox(Err.Number & ":" & Err.Description)
-        DisposeIfSet(GridPen1)
-        DisposeIfSet(LinePen)
-        DisposeIfSet(CoFont)
-        DisposeIfSet(CoFont2)
-        DisposeIfSet(CoFont3)
-        DisposeIfSet(br0)
-        DisposeIfSet(br1)
-        DisposeIfSet(br2)
-        DisposeIfSet(br3)
-        DisposeIfSet(br4)
-        DisposeIfSet(br5)
-        DisposeIfSet(br6)
-        DisposeIfSet(G)
-    End Sub
-
-    Private Sub DisposeIfSet(ByVal d As IDisposable)
-        If d IsNot Nothing Then d.Dispose()
+        DisposeAll(GridPen1, LinePen, CoFont, CoFont2, CoFont3, br0, br1, br2, br3, br4, br5, br6, G)
     End Sub
 
     ''' <summary>

@@ -558,14 +558,8 @@ Partial Public Class Form1
 
 ErrPGAGraph:
         MsgBox(Err.Number & ":" & Err.Description)
-        DisposeDrawing(pic, tplpen, tlblpen, ftCMD1, ftCMD2, ftCMD3, BRTab10, BRBlk, BRDnBlue, BRGRN, BRBrwn, BRRED, BRTurques)
+        DisposeAll(pic, tplpen, tlblpen, ftCMD1, ftCMD2, ftCMD3, BRTab10, BRBlk, BRDnBlue, BRGRN, BRBrwn, BRRED, BRTurques)
 
-    End Sub
-
-    Private Sub DisposeDrawing(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
     End Sub
 
     Public Sub UserUseCG()

@@ -261,13 +261,13 @@ Partial Public Class Form1
             End If
 
             ' 変数の削除
-            Call DisposePrintObjects(fontPrintText, fontHead, fontTitle, fontMsg, pen)
+            Call DisposeAll(fontPrintText, fontHead, fontTitle, fontMsg, pen)
             Exit Sub
 ' Any runtime error shows its number and description, releases the page objects and resets the
 ' static counters so the next print job starts from the first row.
 ErrHand:
         MsgBox(Err.Number & ":" & Err.Description)
-        Call DisposePrintObjects(fontPrintText, fontHead, fontTitle, fontMsg, pen)
+        Call DisposeAll(fontPrintText, fontHead, fontTitle, fontMsg, pen)
         initValue = 0
         slideNo = 0
         pagecount = 0
@@ -452,11 +452,11 @@ ErrHand:
             End If
 
             ' 変数の削除
-            Call DisposePrintObjects(fontPrintText, fontHead, fontTitle, fontMsg)
+            Call DisposeAll(fontPrintText, fontHead, fontTitle, fontMsg)
             Exit Sub
 ErrHand:
         MsgBox(Err.Number & ":" & Err.Description)
-        Call DisposePrintObjects(fontPrintText, fontHead, fontTitle, fontMsg)
+        Call DisposeAll(fontPrintText, fontHead, fontTitle, fontMsg)
         initValue = 0
         slideNo = 0
         pagecount = 0
@@ -659,12 +659,6 @@ ErrHand:
         Next i
 
 
-    End Sub
-
-    Private Sub DisposePrintObjects(ByVal ParamArray items() As IDisposable)
-        For Each item As IDisposable In items
-            If item IsNot Nothing Then item.Dispose()
-        Next
     End Sub
 
 

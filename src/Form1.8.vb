@@ -201,13 +201,13 @@ Partial Public Class Form1
             PhFont16.Dispose()
             PhFont16 = Nothing
         End If
-		DisposeFonts(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
+		DisposeAll(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
 		Exit Sub
 ' Any runtime error jumps here and is shown as number and description, and the Static counters
 ' keep their values.
 Err_Renamed:
 		MsgBox(Err.Number & ":" & Err.Description)
-		DisposeFonts(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
+		DisposeAll(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
 
 	End Sub
 	''' <summary>
@@ -233,11 +233,6 @@ Err_Renamed:
 		e.Graphics.DrawLine(sepPen, ix + 928, iy1, ix + 928, iy2)
 		e.Graphics.DrawLine(sepPen, ix + 1000, iy1, ix + 1000, iy2)
 		sepPen.Dispose()
-	End Sub
-	Private Sub DisposeFonts(ByVal ParamArray fonts() As Font)
-		For Each f As Font In fonts
-			If f IsNot Nothing Then f.Dispose()
-		Next
 	End Sub
 	''' <summary>
 	''' Uses the same paging as AppCode19PrintA with a 9-column layout 910 units wide. Its Static
@@ -386,11 +381,11 @@ Err_Renamed:
 			PhFont16.Dispose()
 			PhFont16 = Nothing
 		End If
-		DisposeFonts(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
+		DisposeAll(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
 		Exit Sub
 Err_Renamed:
 		MsgBox(Err.Number & ":" & Err.Description)
-		DisposeFonts(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
+		DisposeAll(PhFont06, PhFont07, PhFont09, PhFont10, PhFont16)
 
 	End Sub
 	''' <summary>
