@@ -602,12 +602,16 @@ ErrHand:
             iy1 = Module1.MarginTop + 61 * bb + 65 + 3 * bb '取消線開始位置
             e.Graphics.DrawString("ページ : " & CStr(initValue), fontPrintText, Brushes.Black, intMarginLeft + 300, iy1)
 
-            ' This method always ends the job after one page. HasMorePages is never set True, so
-            ' rows from index 60 onward are not printed.
-            e.HasMorePages = False
-            initValue = 0   'IX、EXは0～
-            slideNo = 0     '行は１～35、36（初回が１となっている）
-            pagecount = 0
+            ' A full page that did not hold the last row asks for the next one, which goes on from
+            ' row 60 * initValue.
+            If hh = iy2 And slideNo < Module1.printLineCount - 1 Then
+                e.HasMorePages = True
+            Else
+                e.HasMorePages = False
+                initValue = 0   'IX、EXは0～
+                slideNo = 0     '行は１～35、36（初回が１となっている）
+                pagecount = 0
+            End If
 
             ' 変数の削除
             fontPrintText.Dispose()

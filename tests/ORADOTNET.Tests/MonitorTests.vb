@@ -29,7 +29,7 @@ Public Class MonitorTests
     ''' A copy of the instance built from the seed in a folder of its own (ORADOTNET_DB_DIR), for
     ''' tests that change rows from outside as sqlite3 does; the shared ORCL.db keeps the seed.
     ''' </summary>
-    Private Class ScratchDb
+    Friend Class ScratchDb
         Implements IDisposable
 
         Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "oradotnet-" & Guid.NewGuid().ToString("N"))

@@ -105,6 +105,21 @@ Public Class PrintTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' ｷｬｯｼｭﾋｯﾄ率 prints 60 rows a page, so 76 rows take two pages, and the next job starts
+    ''' again from the first row.
+    ''' </summary>
+    <Fact>
+    Public Sub ACacheHitListOfMoreThanSixtyRowsGoesOnToASecondPage()
+        Using db As New MonitorTests.ScratchDb(), app As New App()
+            db.Run("INSERT INTO V$ROWCACHE SELECT * FROM V$ROWCACHE; INSERT INTO V$ROWCACHE SELECT * FROM V$ROWCACHE")
+            app.Open("全体情報\ｷｬｯｼｭﾋｯﾄ率")
+            Dim first = Pages(app.Main.PrintDocument1)
+            Assert.Equal(2, first.Length)
+            Assert.True(Same(first(0), Pages(app.Main.PrintDocument1)(0)), "a second job starts at row 1")
+        End Using
+    End Sub
+
     ''' <summary>The date in each page's heading is written in the era of today.</summary>
     <Fact>
     Public Sub TheHeadingsDateIsInTodaysEra()
