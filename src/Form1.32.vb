@@ -624,7 +624,8 @@ Partial Public Class Form1
 
             g2.DrawRectangle(Pens.Black, nosx, winTopY, seg_length, width2)
 
-            last_width(loop_cou) = seg_length
+            ' The next table's share on this segment starts where this one ends.
+            last_width(loop_cou) = last_width(loop_cou) + fsx_old * rsSize(i) / UnitSizeKB
 
         Next
 

@@ -151,6 +151,23 @@ Public Class GraphTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' With HR's transaction moved to _SYSSMU3$, SCOTT's 8 kb (2 px) and HR's 24 kb (6 px) share
+    ''' that segment's bar: HR's part starts at x 322, in the colour of its legend square.
+    ''' </summary>
+    <Fact>
+    Public Sub TwoTransactionsOnOneSegmentShareItsBar()
+        Using db As New MonitorTests.ScratchDb(), app As New App(), boxes As New Dialogs()
+            db.Run("UPDATE V$TRANSACTION SET XIDUSN=3 WHERE ADDR='000000008D6E5C30'")
+            app.Open("グラフィックス\ﾛｰﾙﾊﾞｯｸ使用状況")
+            Press(app.Main.Button5)
+            Assert.Equal("", boxes.Text)
+            Dim legend = Pixel(app.Main, 12, 657).ToArgb()
+            Assert.NotEqual(Color.CadetBlue.ToArgb(), legend)
+            Assert.Equal(legend, Pixel(app.Main, 325, 308).ToArgb())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheTimerRedrawsTheRollbackUseAfterTheInstanceChanges()
         Dim dir = Path.Combine(Path.GetTempPath(), "oradotnet-graph-" & Guid.NewGuid().ToString("N"))
