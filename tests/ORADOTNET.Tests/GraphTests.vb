@@ -1,5 +1,4 @@
 Imports System.Drawing
-Imports System.IO
 Imports System.Reflection
 
 ''' <summary>
@@ -170,32 +169,21 @@ Public Class GraphTests
 
     <Fact>
     Public Sub TheTimerRedrawsTheRollbackUseAfterTheInstanceChanges()
-        Dim dir = Path.Combine(Path.GetTempPath(), "oradotnet-graph-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(dir)
-        Environment.SetEnvironmentVariable("ORADOTNET_DB_DIR", dir)
-        Try
-            Using app As New App(), boxes As New Dialogs()
-                app.Open("グラフィックス\ﾛｰﾙﾊﾞｯｸ使用状況")
-                Press(app.Main.Button5)
-                Assert.Equal(1302528L, rbSizeG(1))
-                Using sqlite = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("sqlite3",
-                        """" & Path.Combine(dir, "ORCL.db") & """ ""UPDATE V$ROLLSTAT SET RSSIZE=2351104 WHERE USN=1""") With {.UseShellExecute = False})
-                    sqlite.WaitForExit()
-                End Using
-                Press(app.Main.Button11)
-                Dim until = Now.AddSeconds(8)
-                While rbSizeG(1) = 1302528L AndAlso Now < until
-                    Threading.Thread.Sleep(50)
-                    Application.DoEvents()
-                End While
-                Assert.Equal(2351104L, rbSizeG(1))
-                Assert.Equal("データを更新しました。", app.Main.Label4.Text)
-                Assert.Equal("", boxes.Text)
-            End Using
-        Finally
-            Environment.SetEnvironmentVariable("ORADOTNET_DB_DIR", Nothing)
-            Directory.Delete(dir, True)
-        End Try
+        Using db As New MonitorTests.ScratchDb(), app As New App(), boxes As New Dialogs()
+            app.Open("グラフィックス\ﾛｰﾙﾊﾞｯｸ使用状況")
+            Press(app.Main.Button5)
+            Assert.Equal(1302528L, rbSizeG(1))
+            db.Run("UPDATE V$ROLLSTAT SET RSSIZE=2351104 WHERE USN=1")
+            Press(app.Main.Button11)
+            Dim until = Now.AddSeconds(8)
+            While rbSizeG(1) = 1302528L AndAlso Now < until
+                Threading.Thread.Sleep(50)
+                Application.DoEvents()
+            End While
+            Assert.Equal(2351104L, rbSizeG(1))
+            Assert.Equal("データを更新しました。", app.Main.Label4.Text)
+            Assert.Equal("", boxes.Text)
+        End Using
     End Sub
 
     <Fact>

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>
 ''' The 全体情報 reports and the 付録 page, opened through the tree as a user opens them. Expected
 ''' rows are written with "|" between cells and come from the seed (stubs/OleDb/ORCL.sql).
@@ -99,28 +97,17 @@ Public Class ReportTests
     ' with sqlite3 as the README says, so the other tests keep the seed's rows.
     <Fact>
     Public Sub ARowAddedToTheInstanceShowsWhenTheReportIsOpenedAgain()
-        Dim folder = Path.Combine(Path.GetTempPath(), "oradotnet-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(folder)
-        Environment.SetEnvironmentVariable("ORADOTNET_DB_DIR", folder)
-        Try
-            Using app As New App(), boxes As New Dialogs()
-                app.Open("全体情報\ごみ箱(Recyclebin)")
-                Assert.Equal(3, app.Main.ListView3.Items.Count)
-                Dim sqlite = Process.Start(New ProcessStartInfo("sqlite3", """" & Path.Combine(folder, "ORCL.db") & """ " &
-                    """INSERT INTO DBA_RECYCLEBIN VALUES('HR','BIN$Qm9vdHN0cmFwQmluMDE=$0','JOBS_OLD','DROP','TABLE'," &
-                    "'USERS','2011-06-12:18:30:05','2011-06-13:09:41:27',2447311,NULL,'YES','YES',51870,51870,51870,24)""") With {.UseShellExecute = False})
-                sqlite.WaitForExit()
-                Assert.Equal(0, sqlite.ExitCode)
-                app.Open("全体情報")
-                app.Open("全体情報\ごみ箱(Recyclebin)")
-                Assert.Equal("", boxes.Text)
-                Assert.Equal(4, app.Main.ListView3.Items.Count)
-                Assert.Contains(Cells(app.Main.ListView3), Function(r) r.Contains("|HR|BIN$Qm9vdHN0cmFwQmluMDE=$0|JOBS_OLD|192|DROP|TABLE|USERS|2011-06-12:18:30|2011-06-13:09:41|はい|はい"))
-            End Using
-        Finally
-            Environment.SetEnvironmentVariable("ORADOTNET_DB_DIR", Nothing)
-            Directory.Delete(folder, True)
-        End Try
+        Using db As New MonitorTests.ScratchDb(), app As New App(), boxes As New Dialogs()
+            app.Open("全体情報\ごみ箱(Recyclebin)")
+            Assert.Equal(3, app.Main.ListView3.Items.Count)
+            db.Run("INSERT INTO DBA_RECYCLEBIN VALUES('HR','BIN$Qm9vdHN0cmFwQmluMDE=$0','JOBS_OLD','DROP','TABLE'," &
+                "'USERS','2011-06-12:18:30:05','2011-06-13:09:41:27',2447311,NULL,'YES','YES',51870,51870,51870,24)")
+            app.Open("全体情報")
+            app.Open("全体情報\ごみ箱(Recyclebin)")
+            Assert.Equal("", boxes.Text)
+            Assert.Equal(4, app.Main.ListView3.Items.Count)
+            Assert.Contains(Cells(app.Main.ListView3), Function(r) r.Contains("|HR|BIN$Qm9vdHN0cmFwQmluMDE=$0|JOBS_OLD|192|DROP|TABLE|USERS|2011-06-12:18:30|2011-06-13:09:41|はい|はい"))
+        End Using
     End Sub
 
 End Class
